@@ -1,0 +1,24 @@
+Partial Class frmPDF
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents butKommentareDrucken As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents timStart As System.Windows.Forms.Timer
+    Friend WithEvents panPDFViewBack As System.Windows.Forms.Panel
+    Friend WithEvents tvWoerterbuch As Infragistics.Win.UltraWinTree.UltraTree
+    Friend WithEvents panMainTopSearch As Infragistics.Win.Misc.UltraPanel
+    Friend WithEvents txtSearch As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents lblDokuTitel As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents tabPDFGesamt As Infragistics.Win.UltraWinTabControl.UltraTabControl
+    Friend WithEvents UltraTabSharedControlsPage2 As Infragistics.Win.UltraWinTabControl.UltraTabSharedControlsPage
+    Friend WithEvents tabSuchen As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents tabInhalt As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents tabWoerterbuch As Infragistics.Win.UltraWinTabControl.UltraTabPageControl
+    Friend WithEvents panBottom As Infragistics.Win.Misc.UltraPanel
+    Friend WithEvents txtSuchen As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents splitDokumenteZusatz As Infragistics.Win.Misc.UltraSplitter
+    Friend WithEvents panDokumenteZusatz As Infragistics.Win.Misc.UltraPanel
+    Friend WithEvents dgDokumenteZusatz As Infragistics.Win.UltraWinGrid.UltraGrid
+    Friend WithEvents panDokumenteZusatzLeft As Infragistics.Win.Misc.UltraPanel
+    Friend WithEvents butDokumenteZusatzSpeichern As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents tvVolltext As Infragistics.Win.UltraWinTree.UltraTree
+End Class
