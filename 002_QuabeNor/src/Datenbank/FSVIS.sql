@@ -1,0 +1,17 @@
+-- FSVIS.fgd: full-text index per page (staArtikelInhaltSeiten). Written by the update writers of
+-- the reader and of the service (which keeps its own FSVIS.fgd in the same layout), read by
+-- modSuchen. ID is an AutoNumber left to the database.
+--
+-- A .fgd file is a SQLite file, opened through the OleDb stand-in (stubs/OleDb). Types as the
+-- stand-in reads them: TEXT (IDs, names, memo text) -> String, INTEGER -> Int64, BIT (Yes/No)
+-- -> Boolean, DATETIME -> Date (stored as text 'yyyy-MM-dd HH:mm:ss'), DOUBLE -> Double.
+-- Each table has the primary key the OleDbCommandBuilder needs for UPDATE and DELETE.
+
+CREATE TABLE staArtikelInhaltSeiten (
+    ID                                 INTEGER PRIMARY KEY AUTOINCREMENT,
+    IDArtikel                          TEXT,
+    Seite                              INTEGER,
+    Inhalt                             TEXT
+);
+
+CREATE INDEX idxArtikelInhaltSeitenIDArtikel ON staArtikelInhaltSeiten (IDArtikel);
