@@ -84,6 +84,7 @@ Module modUpdateAppServerClientSchreiben
         ' The Write routines take their input data and the service from these module fields, not
         ' from parameters. The fields must be set before the first Write call.
         dsUpdate = dsClientUPDaten
+        strAktMeldung = ""
         aktRENBEDORService = aktRENBEDORLokalService
 
         ' Both cut-off dates are fixed once per run and passed unchanged to every UpdateGetFile

@@ -63,6 +63,7 @@ Module modUpdateServerClientSchreiben
         ' The run state is copied only after the connections are open, so a failed open leaves the
         ' Write methods unused.
         dsUpdate = dsClientUPDaten
+        strAktMeldung = ""
         aktRENBEDORService = aktRENBEDORLokalService
         datLokalStichdatum = datStichdatum
         datLokalLetztesStichdatum = datLetztesStichdatum

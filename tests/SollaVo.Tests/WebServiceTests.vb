@@ -97,6 +97,36 @@ Public Class WebServiceTests
         Assert.Equal("NEIN", SollaVo.strClientInfoDecrypt(arrEnde(3)))
     End Sub
 
+    <Fact>
+    Public Sub DoWork_TaeglicherLauf_SchreibtProduktgruppenInhaltUndLog()
+        ' J1, J2, J3/J6 and J10 as the timer runs them: the local licence is refused by the
+        ' licence check, so the group gets the content-only update, without downloads.
+        LizenzEintragen()
+        Dim strLog As String = objDienst.TaeglicherLauf(strLokalOrdner)
+
+        Assert.Contains(SollaVo.strLizenzNichtPruefbar, strLog)
+        Assert.Contains("Update der Produktgruppe: Strasse", strLog)
+        Assert.Equal(2, Lesen(Path.Combine(strLokalOrdner, "RENBEDOR2.fgd"), "SELECT IDProduktgruppe FROM vgProduktgruppe").Rows.Count)
+        Assert.Equal(1, Lesen(Path.Combine(strLokalOrdner, "RENBEDOR2.fgd"), "SELECT IDArtikel FROM staProduktgruppenArtikelgruppenArtikel WHERE IDArtikel = 'A1'").Rows.Count)
+        Assert.False(File.Exists(Path.Combine(strLokalOrdner, "A1.pdf")))
+    End Sub
+
+    <Fact>
+    Public Sub CheckSoftware_NeuereVersion_StopptProduktgruppe()
+        LizenzEintragen()
+        File.WriteAllText(Path.Combine(strServerOrdner, "Softwareversion.txt"), "9.0")
+        Dim strLog As String = objDienst.UpdateWebStartLauf(strLokalOrdner)
+
+        Assert.Contains("Es wird eine neue Softwareversion benötigt!", strLog)
+        Assert.Equal(0, Lesen(Path.Combine(strLokalOrdner, "RENBEDOR2.fgd"), "SELECT IDArtikel FROM staProduktgruppenArtikelgruppenArtikel").Rows.Count)
+    End Sub
+
+    Private Sub LizenzEintragen()
+        Ausfuehren(Path.Combine(strLokalOrdner, "RENBEDOR2.fgd"), "INSERT INTO vgProduktgruppe (IDProduktgruppe, IDINTProduktgruppe, Bezeichnung) VALUES (@p0, @p1, @p2)", "PG1", 1, "Strasse alt")
+        Ausfuehren(Path.Combine(strLokalOrdner, "RENBEDOR2.fgd"), "INSERT INTO staLizenzen (IDLizenzen, Lizenznummer, Name, Ort, Lizenzkey, Registrierung, Freischaltung, IDLizenzart, IDINTProduktgruppe) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8)",
+                   "L1", 1, "Kunde", "Ort", "LIZENZ", "REGISTRIERUNG", "FREISCHALTUNG", 3, 1)
+    End Sub
+
     Private Sub ServerdatenFuellen()
         File.WriteAllBytes(Path.Combine(strServerOrdner, "A1.pdf"), bytDokument)
         Dim strDB As String = Path.Combine(strServerOrdner, "RENBEDOR2.fgd")
@@ -196,6 +226,42 @@ Public Class clsDienstInDomaene
         Dim objArgumente() As Object = {"", strMachineID, strIDProduktgruppe, Now, SollaVo.GetLetzterStichtag(Now), strName, strOrt, strLizenzkey, strRegistrierkey, strFreischaltkey, "", False}
         objMethode.Invoke(Nothing, objArgumente)
         Return CStr(objArgumente(0))
+    End Function
+
+    ''' <summary>
+    ''' J1 to J10 as the service's timer runs them (TimerService.DoWork, Private), with Settings.xml
+    ''' pointing at the data folder and the current minute; returns the run log it wrote.
+    ''' </summary>
+    Public Function TaeglicherLauf(ByVal strDBPfad As String) As String
+        Dim objManager As New SollaVo.SettingsManager
+        Dim strOrdner As String = Path.Combine(objManager.GetSpecialFolder("CommonApplicationData"), "QuabeNor")
+        Dim strDatei As String = Path.Combine(strOrdner, "Settings.xml")
+        Dim bytAlt() As Byte = If(File.Exists(strDatei), File.ReadAllBytes(strDatei), Nothing)
+        Directory.CreateDirectory(strOrdner)
+        Dim objSettings As New SollaVo.Settings
+        objSettings.ServerDBParameter.LocalServer = strDBPfad
+        Try
+            Do
+                objSettings.ServerDBParameter.UpdateTime = Now.ToString("HHmm")
+                objManager.Save(objSettings, strDatei)
+                Dim objTimer As New SollaVo.TimerService
+                GetType(SollaVo.TimerService).GetMethod("DoWork", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(objTimer, {Nothing, Nothing})
+            Loop Until Directory.GetFiles(strDBPfad, "RENBEDORService*.log").Length > 0 OrElse objSettings.ServerDBParameter.UpdateTime = Now.ToString("HHmm")
+        Finally
+            If bytAlt Is Nothing Then File.Delete(strDatei) Else File.WriteAllBytes(strDatei, bytAlt)
+        End Try
+        Return File.ReadAllText(Directory.GetFiles(strDBPfad, "RENBEDORService*.log").Single())
+    End Function
+
+    ''' <summary>
+    ''' UpdateWebStart on the data folder; returns its log text.
+    ''' </summary>
+    Public Function UpdateWebStartLauf(ByVal strDBPfad As String) As String
+        Dim strMeldung As String = ""
+        SollaVo.strSYSDBPfad = strDBPfad
+        SollaVo.SetConnectionString(strDBPfad)
+        SollaVo.UpdateWebStart(strMeldung, False)
+        Return strMeldung
     End Function
 
 End Class
