@@ -417,6 +417,9 @@ Partial Public Class frmHaupt
 	''' All exceptions here are swallowed so that closing always goes ahead.
 	''' </summary>
 	Private Sub frmHaupt_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+		' Application.Exit below closes this form again (under Mono it raises FormClosing anew).
+		If bolSYSClosing Then Exit Sub
+		bolSYSClosing = True
 		Try
 
 			' Form start and last subscription are not written once the current licence has been
