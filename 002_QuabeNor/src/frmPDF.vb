@@ -74,21 +74,4 @@ Partial Public Class frmPDF
     Dim bolMitWoerterbuch, bolDokumentZusatz, bolAppProduktZusatz, bolAppDokumentZusatz As Boolean
     Private mstrInfo As StringBuilder
 
-    ''' <summary>
-    ''' The alias names the Unicode entry point, and Auto marshals strings as Unicode on NT-based
-    ''' Windows, so the two agree. pDefault may be IntPtr.Zero to open with default access.
-    ''' </summary>
-    Private Declare Auto Function OpenPrinter Lib "winspool.drv" Alias "OpenPrinterW" (ByVal pPrinterName As String, ByRef hPrinter As IntPtr, ByVal pDefault As IntPtr) As Boolean
-    ''' <summary>
-    ''' Every handle obtained from OpenPrinter has to be released here, even when a later GetPrinter
-    ''' call fails.
-    ''' </summary>
-    Private Declare Auto Function ClosePrinter Lib "winspool.drv" Alias "ClosePrinter" (ByVal hPrinter As IntPtr) As Boolean
-    ''' <summary>
-    ''' pPrinter points to an unmanaged buffer of cbBuf bytes whose layout depends on dwLevel. If
-    ''' the buffer is too small, the call returns False and pcbNeeded receives the required size, so
-    ''' callers ask once with size zero, allocate, then call again.
-    ''' </summary>
-    Private Declare Auto Function GetPrinter Lib "winspool.drv" Alias "GetPrinterW" (ByVal hPrinter As IntPtr, ByVal dwLevel As Integer, ByVal pPrinter As IntPtr, ByVal cbBuf As Integer, ByRef pcbNeeded As Integer) As Boolean
-
 End Class

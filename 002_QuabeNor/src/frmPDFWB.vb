@@ -49,22 +49,6 @@ Partial Public Class frmPDFWB
 
     Private mstrInfo As System.Text.StringBuilder 'Info über Druckerkonfiguration
 
-    ''' <summary>
-    ''' Declared Auto with the W alias, so strings are marshalled as Unicode to match OpenPrinterW.
-    ''' Every handle it returns must be released through ClosePrinter, even when a later GetPrinter
-    ''' call fails.
-    ''' </summary>
-    Private Declare Auto Function OpenPrinter Lib "winspool.drv" Alias "OpenPrinterW" (ByVal pPrinterName As String, ByRef hPrinter As System.IntPtr, ByVal pDefault As System.IntPtr) As Boolean
-
-    Private Declare Auto Function ClosePrinter Lib "winspool.drv" (ByVal hPrinter As System.IntPtr) As Boolean
-
-    ''' <summary>
-    ''' The caller owns the unmanaged buffer passed as pPrinter and must free it. With Win32 this is
-    ''' usually called twice: first with cbBuf 0 to learn the size in pcbNeeded, then with a buffer
-    ''' of that size. dwLevel selects which PRINTER_INFO layout gets written.
-    ''' </summary>
-    Private Declare Auto Function GetPrinter Lib "winspool.drv" Alias "GetPrinterW" (ByVal hPrinter As System.IntPtr, ByVal dwLevel As Integer, ByVal pPrinter As System.IntPtr, ByVal cbBuf As Integer, ByRef pcbNeeded As Integer) As Boolean
-
 #End Region
 
     'Hinweis: Die folgende Prozedur ist für den Windows Form-Designer erforderlich.

@@ -1,0 +1,53 @@
+Imports System.Windows.Forms
+Imports QuabeNor
+
+''' <summary>
+''' Issue 8 (Start) und 3 (Datenbanken): der Reader startet auf einem Datenordner, liest alle
+''' Tabellen und füllt seine Bäume daraus; beim Schließen speichert er die Fensterlage.
+''' Settings.xml im gemeinsamen Ordner wird vorher gesichert und danach wiederhergestellt.
+''' </summary>
+Public Class StartTests
+    Implements IDisposable
+
+    Private ReadOnly strDaten As String = NeuerDatenordner("RENBEDOR3", "FSVIG", "FSVIS", "FSVWB")
+    Private ReadOnly strSettings As String = Path.Combine(New SettingsManager().GetSpecialFolder("CommonApplicationData"), "QuabeNor", "Settings.xml")
+    Private ReadOnly bytSettingsAlt() As Byte
+
+    Public Sub New()
+        If File.Exists(strSettings) Then bytSettingsAlt = File.ReadAllBytes(strSettings) : File.Delete(strSettings)
+        Dim strDB As String = Path.Combine(strDaten, "RENBEDOR3.fgd")
+        Ausfuehren(strDB, "INSERT INTO vgProduktgruppe (IDProduktgruppe, IDINTProduktgruppe, Bezeichnung, Sortierung, nAktiv) VALUES (@p1, @p2, @p3, @p4, @p5)", "PG-RVS", 1, "RVS Straßenwesen", 1, True)
+        Ausfuehren(strDB, "INSERT INTO staLizenzen (IDLizenzen, Lizenznummer, Name, Ort, Lizenzkey, Registrierung, Freischaltung, IDLizenzart, IDINTProduktgruppe) VALUES (@p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8, @p9)", "L1", 1, "Muster", "Wien", "ABCDE-FGHIJ", "REG", "FREI", 1, 1)
+        Ausfuehren(strDB, "INSERT INTO pubRENBEDORAktuellStrasse (IDArtikel, Sortierung, Bezeichnung, ArtikelLink, ArtikelDatei, ArtikelExt, Ausgabedatum, nAktiv) VALUES (@p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8)", "AK1", 1, "Heft 1/2026", "\AK1.pdf", "AK1.pdf", "pdf", New Date(2026, 1, 1), True)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If bytSettingsAlt Is Nothing Then File.Delete(strSettings) Else File.WriteAllBytes(strSettings, bytSettingsAlt)
+        OrdnerLoeschen(strDaten)
+    End Sub
+
+    <Fact>
+    Public Sub Start_AufDatenordner_FuelltBaeumeUndSpeichertFensterlage()
+        Dim strFehler As String = ""
+        Assert.True(modGetSetRegistry.RegDatenschreiben(strDaten, strDaten, "", "", "", strFehler), strFehler)
+
+        Using objMeldungen As New clsMeldungen(DialogResult.No)
+            Dim frm As New frmHaupt
+            frm.Show()
+            Pumpen(Function() modGlobals.bolSYSStartReady)
+            Assert.True(modGlobals.bolSYSStartReady)
+            ' MakeStart hat alle Tabellen der frischen Datenbank gelesen: eine fehlgeschlagene
+            ' Abfrage käme als Meldung.
+            Assert.Equal("", String.Join("|", objMeldungen.lstTexte))
+            Assert.Equal("RVS Straßenwesen", modGlobals.dtProduktgruppen.Rows(0)("Bezeichnung"))
+            ' Ohne gültige Lizenz (jeder Schlüssel wird abgewiesen) bleiben RVS/RVE verborgen,
+            ' RENBEDOR-aktuell zeigt seine Hefte.
+            Dim tvAktuellStrasse As Infragistics.Win.UltraWinTree.UltraTree = frm.Controls.Find("tvAktuellStrasse", True).Single()
+            Assert.Contains(tvAktuellStrasse.Nodes.Cast(Of Infragistics.Win.UltraWinTree.UltraTreeNode), Function(n) n.Text = "Heft 1/2026")
+            frm.Close()
+            Pumpen()
+        End Using
+        Assert.NotEqual("", New SettingsManager().Load(strSettings).ALLGEMEIN.Start)
+    End Sub
+
+End Class
