@@ -419,7 +419,9 @@ Module modDatenFind
 
                 ' ** Gueltig
                 If LizenzPDFDaten.bolGueltig = False Then
-                    LizenzPDFDaten.bolGueltig = True
+                    If Not IsDBNull(drLizenzen("Gueltig")) AndAlso drLizenzen("Gueltig") = True Then
+                        LizenzPDFDaten.bolGueltig = True
+                    End If
                 End If
 
                 ' Only in the licence branch, and only when no other source granted printing, does

@@ -366,7 +366,8 @@ Public Class DokumentTests
 
     <Fact>
     Public Sub Woerterbuch_DokumentOeffnetImWoerterbuchViewerMitBegriffsliste()
-        ' Einzelbezugs-Lizenz mit dem Wörterbuch (die Lizenzzeile genügt dem Programm).
+        ' Einzelbezugs-Lizenz mit dem Wörterbuch, hinter der Prüfung.
+        LizenzGueltig()
         modPDFForm.OpenPDF(strIDWoerterbuch & "|" & strWBDatei, "Wörterbuch", frmEltern, False, False, 0)
         Warten(Function() Not modGlobals.bolAktPDFGetOpen)
 
@@ -514,8 +515,11 @@ Public Class DokumentTests
         frmLeser.TreeFillFavoriten()
     End Sub
 
-    ''' <summary>Was eine bestandene Prüfung der Abo-Lizenz setzt: gültig, Drucken erlaubt.</summary>
+    ''' <summary>Was eine bestandene Prüfung der Abo- und der Einzelbezugs-Lizenz setzt: gültig, Drucken erlaubt.</summary>
     Private Sub LizenzGueltig()
+        For Each aktRow As DataRow In modGlobals.dtAppLizenzen.Rows
+            aktRow("Gueltig") = True
+        Next
         For Each aktRow As DataRow In modGlobals.dtProduktgruppen.Rows
             aktRow("Gueltig") = True
             aktRow("Drucken") = True
