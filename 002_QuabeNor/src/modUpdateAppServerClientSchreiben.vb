@@ -176,7 +176,7 @@ Module modUpdateAppServerClientSchreiben
             ' The base must end with a separator. Otherwise "C:\Daten" would also accept
             ' "C:\Daten2\x.pdf" as inside.
             Dim strBasis As String = Path.GetFullPath(strSYSDBPfad & "\")
-            If Not strBasis.EndsWith("\") Then strBasis &= "\"
+            If Not strBasis.EndsWith(Path.DirectorySeparatorChar) Then strBasis &= Path.DirectorySeparatorChar
             Return Path.GetFullPath(strPfad).StartsWith(strBasis, StringComparison.OrdinalIgnoreCase)
         Catch ex As Exception
             Return False

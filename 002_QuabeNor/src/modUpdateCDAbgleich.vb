@@ -22,7 +22,7 @@ Module modUpdateCDAbgleich
     ''' Returns False only when the disc database cannot be opened. A failure while loading a single
     ''' table shows a message box and that table stays empty, but the result is still True.
     ''' </summary>
-    Public Function GetUpdateCDDaten(ByRef dsCDDaten As DataSet, ByVal strCDPfad As String) As Boolean
+    Public Function GetUpdateCDDaten(ByRef dsCDDaten As DataSet, ByVal strCDPfad As String, Optional ByVal strIDProduktgruppe As String = "") As Boolean
         Dim strCon As String
 
         Try
@@ -53,6 +53,13 @@ Module modUpdateCDAbgleich
         WriteArtikelgruppe()
         WriteAktuellStrasse()
         WriteAktuellSchiene()
+        ' With a product group ID only that group's productions stay in staCDProduktion.
+        If strIDProduktgruppe <> "" Then
+            For Each rowCD As DataRow In dsUpdate.Tables("staCDProduktion").Select("IDProduktgruppe <> '" & strIDProduktgruppe.Replace("'", "''") & "'")
+                rowCD.Delete()
+            Next
+            dsUpdate.Tables("staCDProduktion").AcceptChanges()
+        End If
         ' The connection is closed only after every loader has run, because all of them share it.
         myConnData.Close()
         myConnData.Dispose()
