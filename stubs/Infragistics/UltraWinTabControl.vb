@@ -264,7 +264,12 @@ Namespace Infragistics.Win.UltraWinTabControl
             Try
                 Dim lstSoll As List(Of TabPage) = Tabs.lstTabs.Where(Function(t) t.Visible AndAlso t.TabPage IsNot Nothing).Select(Function(t) CType(t.TabPage, TabPage)).ToList
                 For intIndex As Integer = TabPages.Count - 1 To 0 Step -1
-                    If Not lstSoll.Contains(TabPages(intIndex)) Then TabPages.RemoveAt(intIndex)
+                    If Not lstSoll.Contains(TabPages(intIndex)) Then
+                        ' A hidden tab's controls keep binding their data (e.g. a combo's DataSource).
+                        Dim tpVerborgen As TabPage = TabPages(intIndex)
+                        TabPages.RemoveAt(intIndex)
+                        tpVerborgen.BindingContext = New BindingContext
+                    End If
                 Next
                 For intIndex As Integer = 0 To lstSoll.Count - 1
                     If intIndex < TabPages.Count AndAlso TabPages(intIndex) Is lstSoll(intIndex) Then Continue For

@@ -36,9 +36,10 @@ Public Class StartTests
             frm.Show()
             Pumpen(Function() modGlobals.bolSYSStartReady)
             Assert.True(modGlobals.bolSYSStartReady)
-            ' MakeStart hat alle Tabellen der frischen Datenbank gelesen: eine fehlgeschlagene
-            ' Abfrage käme als Meldung.
-            Assert.Equal("", String.Join("|", objMeldungen.lstTexte))
+            ' MakeStart hat alle Tabellen der frischen Datenbank gelesen (eine fehlgeschlagene
+            ' Abfrage käme als Meldung); die Meldungen sind die Ablehnung der Abo-Lizenz.
+            Assert.All(objMeldungen.lstTexte, Sub(strText) Assert.Contains("Abo-Lizenz", strText))
+            Assert.Contains("Die aktuelle Abo-Lizenz ist ungültig!", objMeldungen.lstTexte)
             Assert.Equal("RVS Straßenwesen", modGlobals.dtProduktgruppen.Rows(0)("Bezeichnung"))
             ' Ohne gültige Lizenz (jeder Schlüssel wird abgewiesen) bleiben RVS/RVE verborgen,
             ' RENBEDOR-aktuell zeigt seine Hefte.
