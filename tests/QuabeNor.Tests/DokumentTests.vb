@@ -676,36 +676,6 @@ Public Class DokumentTests
         Return Encoding.ASCII.GetBytes(sbPDF.ToString())
     End Function
 
-    ''' <summary>Fängt Meldungen (MessageBox) ab und beantwortet sie.</summary>
-    Private Class clsMeldungen
-        Implements IDisposable
-
-        Public ReadOnly lstTexte As New List(Of String)
-        Private ReadOnly enmAntwort As DialogResult
-        Private ReadOnly timPruefen As New Timer With {.Interval = 50}
-
-        Public Sub New(Optional ByVal enmAntwort As DialogResult = DialogResult.OK)
-            Me.enmAntwort = enmAntwort
-            AddHandler timPruefen.Tick, AddressOf Pruefen
-            timPruefen.Start()
-        End Sub
-
-        Private Sub Pruefen(ByVal sender As Object, ByVal e As EventArgs)
-            For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
-                If frm.GetType().Name = "MessageBoxForm" AndAlso frm.Visible Then
-                    Dim fiText As FieldInfo = frm.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
-                    lstTexte.Add(CStr(fiText.GetValue(frm)))
-                    frm.DialogResult = enmAntwort
-                End If
-            Next
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            timPruefen.Stop()
-            timPruefen.Dispose()
-        End Sub
-    End Class
-
     ''' <summary>Füllt den Speichern-Dialog (Mono: DialogForm) mit dem Dateinamen und bestätigt.</summary>
     Private Class clsDateiDialog
         Implements IDisposable
