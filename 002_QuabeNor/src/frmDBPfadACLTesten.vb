@@ -37,6 +37,7 @@ Public Class frmDBPfadACLTesten
         Me.txtErgebnis.Size = New Size(460, 120)
         Me.txtErgebnis.Multiline = True
         Me.txtErgebnis.ReadOnly = True
+        Me.txtErgebnis.TabStop = False
         Me.txtErgebnis.ScrollBars = ScrollBars.Vertical
 
         Me.butTesten.Location = New Point(296, 164)

@@ -34,6 +34,7 @@ Public Class frmRENBEDORServiceTesten
         Me.txtErgebnis.Size = New Size(460, 120)
         Me.txtErgebnis.Multiline = True
         Me.txtErgebnis.ReadOnly = True
+        Me.txtErgebnis.TabStop = False
         Me.txtErgebnis.ScrollBars = ScrollBars.Vertical
 
         Me.butTesten.Location = New Point(296, 164)
