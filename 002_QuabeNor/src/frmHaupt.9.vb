@@ -334,6 +334,7 @@ Partial Public Class frmHaupt
                 BB = frm.Width
                 HH = frm.Height
                 frm.SuspendLayout()
+                MdiEreignisseEntfernen(frm)
                 frm.MdiParent = Nothing
                 frm.StartPosition = FormStartPosition.Manual
                 frm.WindowState = FormWindowState.Normal

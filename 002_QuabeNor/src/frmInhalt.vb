@@ -44,6 +44,7 @@ Public Class frmInhalt
                     Dim longHeight As Long = Me.Height
 
                     Me.SuspendLayout()
+                    MdiEreignisseEntfernen(Me)
                     Me.MdiParent = Nothing
                     Me.StartPosition = FormStartPosition.CenterScreen
                     Me.WindowState = FormWindowState.Normal

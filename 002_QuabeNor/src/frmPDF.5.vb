@@ -524,6 +524,7 @@ Partial Public Class frmPDF
                     Dim intWidth As Integer = Me.Width
                     Dim intHeight As Integer = Me.Height
                     Me.SuspendLayout()
+                    MdiEreignisseEntfernen(Me)
                     Me.MdiParent = Nothing
                     Me.StartPosition = FormStartPosition.CenterScreen
                     Me.WindowState = FormWindowState.Normal

@@ -446,6 +446,7 @@ Partial Public Class frmPDFWB
                     intHeight = Me.Height
 
                     Me.SuspendLayout()
+                    MdiEreignisseEntfernen(Me)
                     MdiParent = Nothing
                     StartPosition = FormStartPosition.CenterScreen
                     WindowState = FormWindowState.Normal

@@ -360,6 +360,26 @@ Public Class DokumentTests
         Assert.Contains("/Encrypt", strInhaltSeite)
         Assert.Contains("/Count 1", strInhaltSeite)
     End Sub
+
+    <Fact>
+    Public Sub FensterAusReader_BleibtAlsFreiesFenster()
+        LizenzGueltig()
+        Dim frm As frmPDF = DokumentOeffnen()
+
+        Werkzeug(frm, "mnuAnzeigeAusReader").PerformClick()
+        Pumpen()
+
+        Assert.Null(frm.MdiParent)
+        Assert.False(frm.IsDisposed)
+        Assert.True(frm.Visible)
+        Assert.Empty(frmEltern.MdiChildren)
+        Assert.False(frmEltern.IsDisposed)
+        Assert.Contains("Deckblatt", Seitentext(frm))
+        ' Das freie Fenster lässt sich verschieben, in der Größe ändern und schließen.
+        frm.SetBounds(20, 20, 700, 500)
+        frm.Close()
+        Assert.True(frm.IsDisposed)
+    End Sub
 #End Region
 
 #Region "Wörterbuch"
