@@ -244,7 +244,8 @@ Namespace C1.C1Report
                         g.FillRectangle(objPinsel, objFlaeche)
                     End Using
                 End If
-                Using objSchrift As Font = objFeld.Font.MakeFont, objPinsel As New SolidBrush(objFeld.ForeColor), objFormat As New StringFormat
+                ' NoClip: on a printer Mono's Graphics has empty VisibleClipBounds, and clipped text would not print.
+                Using objSchrift As Font = objFeld.Font.MakeFont, objPinsel As New SolidBrush(objFeld.ForeColor), objFormat As New StringFormat(StringFormatFlags.NoClip)
                     Select Case objFeld.Align
                         Case FieldAlignEnum.LeftTop
                             objFormat.LineAlignment = StringAlignment.Near

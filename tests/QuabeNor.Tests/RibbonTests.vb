@@ -108,13 +108,13 @@ Public Class RibbonTests
     End Function
 
     ''' <summary>
-    ''' Führt objAktion mit dem ersten sichtbaren Fenster vom Typ T aus, sobald es offen ist, und
-    ''' schließt es danach, falls es noch offen ist.
+    ''' Führt objAktion mit dem ersten sichtbaren Fenster vom Typ T (oder mit dem Klassennamen
+    ''' strKlasse) aus, sobald es offen ist, und schließt es danach, falls es noch offen ist.
     ''' </summary>
-    Private Shared Sub BeiFenster(Of T As Form)(ByVal objAktion As Action(Of T))
+    Private Shared Sub BeiFenster(Of T As Form)(ByVal objAktion As Action(Of T), Optional ByVal strKlasse As String = Nothing)
         Dim timWarten As New Timer With {.Interval = 100}
         AddHandler timWarten.Tick, Sub()
-                                       Dim frmOffen As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) f.Visible)
+                                       Dim frmOffen As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) f.Visible AndAlso (strKlasse Is Nothing OrElse f.GetType.Name = strKlasse))
                                        If frmOffen Is Nothing Then Return
                                        timWarten.Stop()
                                        timWarten.Dispose()
@@ -153,6 +153,14 @@ Public Class RibbonTests
         End Using
         GetType(RENBEDORService).GetField("strEinstellungWert", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, strUrl)
     End Sub
+
+    ''' <summary>Die Nummer des letzten Auftrags der CUPS-Warteschlangen (lpstat), 0 ohne Aufträge.</summary>
+    Private Shared Function LetzterDruckauftrag() As Integer
+        Dim objLpstat As Process = Process.Start(New ProcessStartInfo("lpstat", "-W all -o") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim strListe As String = objLpstat.StandardOutput.ReadToEnd()
+        objLpstat.WaitForExit()
+        Return Text.RegularExpressions.Regex.Matches(strListe, "^\S+-(\d+)\s", Text.RegularExpressions.RegexOptions.Multiline).Cast(Of Text.RegularExpressions.Match).Select(Function(m) CInt(m.Groups(1).Value)).DefaultIfEmpty(0).Max()
+    End Function
 
     Private Shared Function Modus(ByVal strPfad As String) As String
         Dim objStat As Process = Process.Start(New ProcessStartInfo("stat", "-c %a """ & strPfad & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
@@ -227,7 +235,7 @@ Public Class RibbonTests
     ''' MakeDruckInhaltsverzeichnis in die Vorschau frmPrint.
     ''' </summary>
     <Fact>
-    Public Sub InhaltsverzeichnisDrucken_VorschauZeigtDieDokumente()
+    Public Sub InhaltsverzeichnisDrucken_VorschauZeigtDieDokumenteUndDruckt()
         ' Ohne Drucker legt Monos Vorschau keine Seiten an und lässt sich nicht schließen.
         Assert.True(Drawing.Printing.PrinterSettings.InstalledPrinters.Count > 0, "Die Druckvorschau braucht einen CUPS-Drucker (cupsd mit einer Warteschlange).")
         Dim dtDruck As DataTable = dtPubInhaltsverzeichnis.Copy
@@ -248,17 +256,23 @@ Public Class RibbonTests
         Dim intSeiten As Integer = 0
         AddHandler objBericht.Document.PrintPage, Sub() intSeiten += 1
         Dim bolDokument As Boolean = False
+        Dim intAuftragVorher As Integer = LetzterDruckauftrag()
         Using frmVorschau As New frmPrint
             frmVorschau.c1Report = objBericht
             BeiFenster(Of frmPrint)(Sub(f)
                                         bolDokument = f.Document Is objBericht.Document
                                         Pumpen(Function() intSeiten > 0)
+                                        ' Der Druckknopf der Werkzeugleiste, dann OK im Druckdialog.
+                                        Dim tbLeiste As ToolBar = f.Controls.OfType(Of ToolBar).Single()
+                                        BeiFenster(Of Form)(Sub(d) CType(d.AcceptButton, Button).PerformClick(), "DialogForm")
+                                        GetType(ToolBar).GetMethod("OnButtonClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(tbLeiste, {New ToolBarButtonClickEventArgs(tbLeiste.Buttons(0))})
                                     End Sub)
             frmVorschau.ShowDialog()
         End Using
 
         Assert.True(bolDokument)
         Assert.True(intSeiten > 0)
+        Assert.True(LetzterDruckauftrag() > intAuftragVorher, "Kein Auftrag in der CUPS-Warteschlange.")
         Assert.Equal(2, dvDruck.Count)
         Assert.StartsWith("RVS 03.01.11 Brückenbau", CStr(dvDruck(0)("TitelGesamt")))
     End Sub
