@@ -143,10 +143,12 @@ Namespace Infragistics.Win.UltraWinTabbedMdi
                 frmEltern.Controls.SetChildIndex(tsTabs, 0)
                 Dim ctlMdi As Control = frmEltern.Controls.OfType(Of MdiClient).FirstOrDefault
                 If ctlMdi IsNot Nothing Then frmEltern.Controls.SetChildIndex(ctlMdi, 0)
+                ' A child taken out of the MDI area (MdiParent = Nothing) raises no MdiChildActivate.
+                If ctlMdi IsNot Nothing Then AddHandler ctlMdi.ControlRemoved, Sub() StreifenAktualisieren()
             End If
             tsTabs.Items.Clear()
             For Each frmKind As Form In dicTabs.Keys.ToArray
-                If frmKind.IsDisposed OrElse frmKind.MdiParent IsNot frmEltern Then Continue For
+                If frmKind.IsDisposed OrElse frmKind.MdiParent IsNot frmEltern OrElse frmKind.Parent Is Nothing Then Continue For
                 Dim frmZiel As Form = frmKind
                 Dim tsbTab As New ToolStripButton(frmKind.Text) With {.Checked = (frmKind Is frmEltern.ActiveMdiChild)}
                 AddHandler tsbTab.Click, Sub() frmZiel.Activate()
