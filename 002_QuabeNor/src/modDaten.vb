@@ -679,7 +679,7 @@ Module modDaten
 
         Dim booEntryOK As Boolean = True
 
-        ' Structure rows with an IDArt other than 1 to 4 add nothing.
+        ' Structure rows with an IDArt other than 1 to 5 add nothing.
         For Each dtRow In arrRows
             strBuch = ""
 
@@ -689,8 +689,8 @@ Module modDaten
             '- - basierend auf dem Artikellink in der gefundenen Strukturzeile nun den jeweiligen Auszug in dtProduktVersionen suchen -----------------------------
             Select Case dtRow.Item("IDArt")     'Strukturelement-Art
 
-                ' Kinds 1 to 3 are copied from the structure row as they are. Their flag, file,
-                ' LizenzOK and uebergang columns stay DBNull.
+                ' Kinds 1 to 3 and 5 are copied from the structure row as they are. Their flag,
+                ' file, LizenzOK and uebergang columns stay DBNull.
                 Case 1      'Grafik
                     '--- Daten aus dtRow
                     dtRow1.BeginEdit()
@@ -724,7 +724,7 @@ Module modDaten
                     dtRow1.EndEdit()
                     dtInhaltsverzeichnis.Rows.Add(dtRow1)
 
-                Case 3       'Link
+                Case 3, 5       'Link, RTF-Text
                     '--- Daten aus dtRow
                     dtRow1.BeginEdit()
                     dtRow1.Item("IDStruktur") = dtRow.Item("IDProduktgruppenStruktur")
