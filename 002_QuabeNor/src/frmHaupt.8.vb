@@ -278,8 +278,8 @@ Partial Public Class frmHaupt
         ' DataTable expressions only read #...# date literals in invariant US order, hence
         ' MM/dd/yyyy with a fresh DateTimeFormatInfo. A reference date of 15 March 2020 becomes
         ' #03/15/2020# whatever the user's culture is. Sorting by Stichdatum DESC puts the newest
-        ' production on or before that date first.
-        drFWL = dtProduktionen.Select("Stichdatum <= #" & datPUBStichtag.ToString("MM/dd/yyyy", New System.Globalization.DateTimeFormatInfo) & "#", "Stichdatum DESC")
+        ' production of the selected group on or before that date first.
+        drFWL = dtProduktionen.Select("IDProduktgruppe='" & strSYSIDProduktgruppe & "' AND Stichdatum <= #" & datPUBStichtag.ToString("MM/dd/yyyy", New System.Globalization.DateTimeFormatInfo) & "#", "Stichdatum DESC")
 
         Dim strLink As String = ""
         Dim strBez As String

@@ -200,6 +200,13 @@ Public Class RibbonTests
     <Fact>
     Public Sub InhaltsverzeichnisAnzeigen_OeffnetVerzeichnisDerProduktion()
         HinterDerPruefung()
+        ' Die neuere Produktion einer anderen Produktgruppe gilt nicht für die gewählte.
+        Dim drAndere As DataRow = dtProduktionen.NewRow
+        drAndere("IDProduktgruppe") = "PG-RVE"
+        drAndere("Bezeichnung") = "RVE 2024"
+        drAndere("InhaltLink") = "INH2024|Inhalt2024.pdf"
+        drAndere("Stichdatum") = #3/1/2024#
+        dtProduktionen.Rows.Add(drAndere)
         Klicken("mnuInhaltsverzeichnisAnzeigen")
 
         Dim frmPDF As Form = PDFFenster()
