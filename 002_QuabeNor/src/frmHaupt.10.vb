@@ -244,7 +244,8 @@ Partial Public Class frmHaupt
     ''' <summary>
     ''' Öffnet die beim letzten Schließen offenen Dokumente wieder, wenn das in den Optionen
     ''' eingestellt ist ("Beim Schließen geöffnete Dokumente laden"). Die Lizenzprüfung von OpenPDF
-    ''' gilt dabei wie beim Öffnen aus dem Inhaltsverzeichnis.
+    ''' gilt dabei wie beim Öffnen aus dem Inhaltsverzeichnis; ein RENBEDOR-aktuell-Dokument öffnet
+    ''' wie aus seinem Baum ohne Lizenzprüfung.
     ''' </summary>
     Private Sub MakeLastDokumente()
         If bolLastDokumenteGeladen Then Exit Sub
@@ -268,7 +269,8 @@ Partial Public Class frmHaupt
                 If strName <> "" Then
                     Select Case CStr(aktRow("Art"))
                         Case "PDF"
-                            OpenPDF(strName, strTitel, Me, False, False, 0)
+                            Dim strID As String = Replace(Split(strName, "|")(0), "'", "''")
+                            OpenPDF(strName, strTitel, Me, False, dtAktuellStrasse.Select("IDArtikel='" & strID & "'").Length + dtAktuellSchiene.Select("IDArtikel='" & strID & "'").Length > 0, 0)
                         Case "WB"
                             OpenPDFWB(strName, strTitel, Me, False, "")
                     End Select
