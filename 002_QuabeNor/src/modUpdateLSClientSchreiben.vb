@@ -70,6 +70,18 @@ Module modUpdateLSClientSchreiben
         strAktServerPfad = strServerPfad
         strAktOfflinePfad = strOfflinePfad
 
+        ' With "inkl. Überprüfung" (bolMakeMD5Lokal) each document to be copied takes its md5FGD
+        ' from its file in the server folder, as in the CD update: RENBEDOR.fgd there holds none.
+        If bolMakeMD5Lokal Then
+            For intTabelle As Integer = 0 To arrAboUpdateTabellen.GetLength(0) - 1
+                Dim strDateiSpalte As String = arrAboUpdateTabellen(intTabelle, 2)
+                If strDateiSpalte = "" OrElse Not dsUpdate.Tables(arrAboUpdateTabellen(intTabelle, 0)).Columns.Contains("md5FGD") Then Continue For
+                For Each rowServer As DataRow In dsUpdate.Tables(arrAboUpdateTabellen(intTabelle, 0)).Select("upDownload = True")
+                    If File.Exists(strServerPfad & "\" & rowServer(strDateiSpalte).ToString) Then rowServer("md5FGD") = MD5FileHash(strServerPfad & "\" & rowServer(strDateiSpalte).ToString)
+                Next
+            Next
+        End If
+
         ' Parents are written before the rows that carry their IDs. The order is product groups,
         ' then contents (IDProduktgruppe), then licences, structures (IDProduktgruppe), versions
         ' (IDProduktgruppenStruktur) and version articles (IDProduktVersion), then article groups

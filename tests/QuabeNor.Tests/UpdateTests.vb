@@ -106,7 +106,7 @@ Public Class UpdateTests
 #Region "Lokaler Server"
 
     <Fact>
-    Public Sub ServerUpdate_SchreibtInDenOfflinePfad()
+    Public Sub ServerUpdate_SchreibtInDenOfflinePfadMitPruefsumme()
         Dim strOffline As String = LokalerOrdner()
         Dim strServer As String = CDOrdner()
         ServerPfadeSetzen(strServer, strOffline)
@@ -121,7 +121,8 @@ Public Class UpdateTests
         End Using
 
         Assert.Equal(bytV3, File.ReadAllBytes(Path.Combine(strOffline, "V3.pdf")))
-        Assert.Equal(1, Lesen(Path.Combine(strOffline, "RENBEDOR3.fgd"), "SELECT * FROM staProduktVersionen WHERE IDProduktVersion = 'V3'").Rows.Count)
+        ' "inkl. Überprüfung" ist angekreuzt: die Prüfsumme kommt aus der Datei.
+        Assert.Equal(MD5Hex(bytV3), Lesen(Path.Combine(strOffline, "RENBEDOR3.fgd"), "SELECT md5FGD FROM staProduktVersionen WHERE IDProduktVersion = 'V3'").Rows(0)(0))
         Assert.Equal(1, Lesen(Path.Combine(strOffline, "FSVIG.fgd"), "SELECT * FROM staArtikelInhalt WHERE IDArtikel = 'V3'").Rows.Count)
     End Sub
 
