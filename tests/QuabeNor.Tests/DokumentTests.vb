@@ -632,7 +632,7 @@ Public Class DokumentTests
     ''' <summary>
     ''' Eine PDF mit Text je Seite (Helvetica) und Lesezeichen auf Seiten (0-basiert).
     ''' </summary>
-    Private Shared Function PDFErzeugen(ByVal arrTexte As String(), ByVal arrLesezeichen As String(), ByVal arrZiele As Integer()) As Byte()
+    Friend Shared Function PDFErzeugen(ByVal arrTexte As String(), ByVal arrLesezeichen As String(), ByVal arrZiele As Integer()) As Byte()
         Dim intSeiten As Integer = arrTexte.Length
         Dim lstObjekte As New List(Of String)
         Dim fncNr As Func(Of Integer, Integer) = Function(i) i + 1

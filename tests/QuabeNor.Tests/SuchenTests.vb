@@ -229,6 +229,67 @@ Public Class SuchenTests
         Assert.Contains(Knotentexte(frmAnsicht.tvInhalt.Nodes), Function(s) s.Contains("Tunnelbau"))
     End Sub
 
+    <Fact>
+    Public Sub Texteintrag_ImBaumDesHauptfensters_DoppelklickZeigtSeinenText()
+        ReaderLaden()
+        Dim tvRVS As Infragistics.Win.UltraWinTree.UltraTree = CType(frmReader.Controls.Find("tvRVS", True)(0), Infragistics.Win.UltraWinTree.UltraTree)
+        tvRVS.ActiveNode = tvRVS.Nodes(0).Nodes(0).Nodes(0).Nodes(0)
+        Assert.Equal("Vorbemerkung", tvRVS.ActiveNode.Text)
+
+        Dim strText As String = ""
+        Using timText As New Timer With {.Interval = 50}
+            AddHandler timText.Tick, Sub()
+                                         Dim frmText As frmRTF = Application.OpenForms.OfType(Of frmRTF)().FirstOrDefault(Function(f) f.Visible)
+                                         If frmText Is Nothing Then Return
+                                         timText.Stop()
+                                         strText = frmText.Text & "|" & frmText.txrText.Text
+                                         frmText.Close()
+                                     End Sub
+            timText.Start()
+            Ereignis(tvRVS, "OnDoubleClick", EventArgs.Empty)
+        End Using
+        Assert.Equal("03.01.10 Vorbemerkung|Hinweise zur Anwendung.", strText.TrimEnd())
+    End Sub
+
+#End Region
+
+#Region "Zuletzt geöffnete Dokumente"
+
+    <Fact>
+    Public Sub LetzteDokumente_AktuellDokument_KommtOhneLizenzpruefungWieder()
+        ReaderLaden()
+        Global.QuabeNor.My.MySettings.Default.bolDokumenteStartLaden = True
+        Try
+            Dim tvAktuell As Infragistics.Win.UltraWinTree.UltraTree = CType(frmReader.Controls.Find("tvAktuellStrasse", True)(0), Infragistics.Win.UltraWinTree.UltraTree)
+            tvAktuell.ActiveNode = tvAktuell.Nodes(1)
+            Ereignis(tvAktuell, "OnDoubleClick", EventArgs.Empty)
+            Pumpen(Function() Not bolAktPDFGetOpen)
+            DokumentGeoeffnet("AS1", "Aktuell Straße 1/2025")
+            ' Schließen merkt sich die offenen Dokumente, der nächste Start öffnet sie wieder.
+            GetType(frmHaupt).GetMethod("SaveLastDokumente", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frmReader, Nothing)
+            Application.OpenForms.OfType(Of frmPDF)().First().Dispose()
+            strAktPDFIDArtikel = ""
+            GetType(frmHaupt).GetField("bolLastDokumenteGeladen", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(frmReader, False)
+            ' Eine Ablehnung (frmMSGBoxNoLizenz) wird geschlossen, damit der Test nicht hängt.
+            Using timLizenz As New Timer With {.Interval = 50}
+                AddHandler timLizenz.Tick, Sub()
+                                               For Each frmAbgelehnt As frmMSGBoxNoLizenz In Application.OpenForms.OfType(Of frmMSGBoxNoLizenz)().ToList()
+                                                   objFaenger.lstMeldungen.Add("keine Lizenz")
+                                                   frmAbgelehnt.Close()
+                                               Next
+                                           End Sub
+                timLizenz.Start()
+                GetType(frmHaupt).GetMethod("MakeLastDokumente", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frmReader, Nothing)
+                Pumpen(Function() Not bolAktPDFGetOpen)
+            End Using
+        Finally
+            Global.QuabeNor.My.MySettings.Default.bolDokumenteStartLaden = False
+        End Try
+
+        DokumentGeoeffnet("AS1", "Aktuell Straße 1/2025")
+        Assert.Empty(objFaenger.lstMeldungen)
+    End Sub
+
 #End Region
 
 #Region "Daten und Umgebung"
@@ -246,6 +307,9 @@ Public Class SuchenTests
         Ausfuehren(strDB, "INSERT INTO staCDProduktion (IDCDProduktion, IDProduktgruppe, Bezeichnung, Stichdatum, nAktiv) VALUES ('P1', 'PG1', 'RVS 2024', '2024-01-01 00:00:00', 0)")
         Ausfuehren(strDB, "INSERT INTO staProduktgruppenstruktur (IDProduktgruppenStruktur, IDProduktgruppe, NUMMER, IDArt, Titel, Sortierung, nAnzeigen, nAktiv) VALUES ('S0', 'PG1', '03', 1, 'Brücken und Tunnel', 1, 0, 0)")
         Ausfuehren(strDB, "INSERT INTO staProduktgruppenstruktur (IDProduktgruppenStruktur, IDProduktgruppe, NUMMER, IDArt, Titel, Sortierung, nAnzeigen, nAktiv) VALUES ('S00', 'PG1', '03.01', 2, 'Allgemeines', 2, 0, 0)")
+        ' Ein Texteintrag (Strukturart 5) vor den Dokumenten, sein Text steht in der Ausnahme.
+        Ausfuehren(strDB, "INSERT INTO staProduktgruppenstruktur (IDProduktgruppenStruktur, IDProduktgruppe, NUMMER, IDArt, Titel, Sortierung, nAnzeigen, nAktiv) VALUES ('S01', 'PG1', '03.01.10', 5, 'Vorbemerkung', 3, 0, 0)")
+        Ausfuehren(strDB, "INSERT INTO staProduktgruppenstrukturAusnahmen (IDProduktgruppenStrukturAusnahmen, IDProduktgruppenStruktur, IDProduktgruppe, NUMMER, IDArt, Titel, BeschreibungRTF) VALUES ('AUS1', 'S01', 'PG1', '03.01.10', 5, 'Vorbemerkung', @p1)", "{\rtf1\ansi Hinweise zur Anwendung.\par}")
         Dim arrDokumente(,) As String = {{"V1", "S1", "03.01.11", "Brückenbau", "Allgemeine Grundlagen für Planung und Bau von Brücken im Straßennetz. Die Brücke aus Spannbeton wird jährlich geprüft, die Ergebnisse der Prüfung werden im Prüfbuch des Bauwerks festgehalten und ausgewertet."},
                                          {"V2", "S2", "03.01.12", "Tunnelbau", "Der Tunnel im Fels braucht eine Belüftung."}}
         For intDok As Integer = 0 To 1
@@ -260,7 +324,9 @@ Public Class SuchenTests
         For Each objSeite In {New With {.intSeite = 1, .strInhalt = "Tunnelbau Einleitung"}, New With {.intSeite = 2, .strInhalt = "Vortrieb"}, New With {.intSeite = 3, .strInhalt = "Der Tunnel im Fels"}}
             Ausfuehren(Path.Combine(strNeu, "FSVIS.fgd"), "INSERT INTO staArtikelInhaltSeiten (IDArtikel, Seite, Inhalt) VALUES ('V2', @p1, @p2)", objSeite.intSeite, objSeite.strInhalt)
         Next
-        Ausfuehren(strDB, "INSERT INTO pubRENBEDORAktuellStrasse (IDArtikel, Bezeichnung, ArtikelLink, ArtikelDatei, ArtikelExt, Ausgabedatum, nAktiv) VALUES ('AS1', 'Aktuell Straße 1/2025', '\AS1.pdf', 'AS1.pdf', 'pdf', '2025-01-01 00:00:00', 0)")
+        Dim bytAktuell() As Byte = DokumentTests.PDFErzeugen({"Aktuell Straße"}, {"Aktuell"}, {0})
+        File.WriteAllBytes(Path.Combine(strNeu, "AS1.pdf"), bytAktuell)
+        Ausfuehren(strDB, "INSERT INTO pubRENBEDORAktuellStrasse (IDArtikel, Bezeichnung, ArtikelLink, ArtikelDatei, ArtikelExt, md5FGD, Ausgabedatum, nAktiv) VALUES ('AS1', 'Aktuell Straße 1/2025', '\AS1.pdf', 'AS1.pdf', 'pdf', @p1, '2025-01-01 00:00:00', 0)", MD5Hex(bytAktuell))
         Ausfuehren(strDB, "INSERT INTO pubRENBEDORAktuellSchiene (IDArtikel, Bezeichnung, ArtikelLink, ArtikelDatei, ArtikelExt, Ausgabedatum, nAktiv) VALUES ('AE1', 'Aktuell Schiene 1/2025', '\AE1.pdf', 'AE1.pdf', 'pdf', '2025-01-01 00:00:00', 0)")
         Ausfuehren(strDB, "INSERT INTO staAppLizenzen (IDAppLizenzen, AppLizenznummer, Name, Ort, Lizenzkey, Registrierung, Freischaltung, IDLizenzart, IDINTApplication) VALUES ('AL1', 1, 'Muster', 'Wien', 'EKEY', 'EREG', 'EFREI', 1, 1)")
         Ausfuehren(strDB, "INSERT INTO staAppArtikel (IDArtikel, Bezeichnung, ArtikelLink, ArtikelDatei, ArtikelExt, Ausgabedatum, IDWoerterbuchProduktion, nAktiv) VALUES ('E1', 'Sonderdruck Fahrbahn', '\E1.pdf', 'E1.pdf', 'pdf', '2024-06-01 00:00:00', '', 0)")
