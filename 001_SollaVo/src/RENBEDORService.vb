@@ -34,12 +34,26 @@ Public Class RENBEDORService
 
     ''' <summary>
     ''' Without the setting Url stays empty, and the first call throws; the callers catch that as
-    ''' "no connection".
+    ''' "no connection". With a proxy server in the part's settings (strSYSProxyServer and the
+    ''' others, read by GetProxydaten) the calls go through it, with the credentials registered
+    ''' under the scheme that strSYSProxyAuthType 0 to 9 names, as the reader's downloads do
+    ''' (modUpdateServerClientSchreiben). Local addresses bypass the proxy.
     ''' </summary>
     Public Sub New()
         MyBase.New()
         If Not String.IsNullOrEmpty(strEinstellungWert) Then
             Me.Url = strEinstellungWert
+        End If
+        If strSYSProxyServer <> "" Then
+            Dim strProxy As String = strSYSProxyServer
+            If InStr(LCase(strProxy), "https://") = 0 Then strProxy = "http://" & Replace(strProxy, "http://", "")
+            Dim strBenutzer As String = strSYSProxyUser
+            If Trim(strSYSProxyDomain) <> "" Then strBenutzer = Trim(strSYSProxyDomain) & "\" & strSYSProxyUser
+            Dim arrTyp() As String = {"Anonymous", "Basic", "Negotiate", "Ntlm", "Digest", "Sicily", "Dpa", "Msn", "External", "Kerberos"}
+            Dim myCC As New System.Net.CredentialCache
+            myCC.Add(New Uri(strProxy), If(strSYSProxyAuthType >= 0 AndAlso strSYSProxyAuthType <= 9, arrTyp(strSYSProxyAuthType), ""), New System.Net.NetworkCredential(strBenutzer, strSYSProxyPassword))
+            Me.Proxy = New System.Net.WebProxy(strProxy, True)
+            Me.Proxy.Credentials = myCC
         End If
     End Sub
 

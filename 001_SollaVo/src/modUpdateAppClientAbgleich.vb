@@ -162,7 +162,7 @@ Module modUpdateAppClientAbgleich
             myCommand.Dispose()
         End Try
 
-        strSQL = "SELECT IDAppProduktVersionArtikel, IDAppProduktVersion, IDArtikel, Sortierung, ArtikelLink, ArtikelDatei, ArtikelExt, md5FGD, PDFSeiten, StartSeite, Ausgabedatum, AenderungsdatumIntern, Ausserkraftdatum, nAktiv"
+        strSQL = "SELECT IDAppProduktVersionArtikel, IDAppProduktVersion, IDArtikel, Sortierung, Bezeichnung, ArtikelLink, ArtikelDatei, ArtikelExt, md5FGD, PDFSeiten, StartSeite, Ausgabedatum, AenderungsdatumIntern, Ausserkraftdatum, nAktiv"
         strSQL += " FROM staAppProduktVersionenArtikel"
 
         myCommand = New System.Data.OleDb.OleDbCommand(strSQL, myConnData)

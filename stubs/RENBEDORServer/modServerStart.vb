@@ -8,6 +8,13 @@ Imports System.Threading
 Module modServerStart
 
     ''' <summary>
+    ''' The parts' proxy settings, read by the linked client class (RENBEDORService.vb); the
+    ''' stand-in makes no calls of its own, so they stay empty.
+    ''' </summary>
+    Public strSYSProxyServer, strSYSProxyUser, strSYSProxyPassword, strSYSProxyDomain As String
+    Public strSYSProxyAuthType As Short
+
+    ''' <summary>
     ''' Every request runs on a pool thread; the listener stops when the process ends.
     ''' </summary>
     Public Function Main(ByVal args() As String) As Integer

@@ -219,16 +219,33 @@ Public Class UpdateTests
     Public Sub WebUpdate_EinzelbezugHinterDerLizenzpruefung_LaedtDokumentUndTraegtDasDatumEin()
         Dim strLokal As String = LokalerOrdner()
         ServerStarten()
+        ' Dazu zwei Versionsartikel und je ein RENBEDOR-aktuell-Artikel; die letzten schreibt der
+        ' Reader mit der Abo-Lizenz, die eine bestandene Prüfung setzt.
+        bolSYSGueltigeAboLizenzVorhanden = True
+        Dim strServerDB As String = Path.Combine(objServer.strDatenordner, "RENBEDOR2.fgd")
+        For Each strID As String In {"VA1", "VA2"}
+            Ausfuehren(strServerDB, "INSERT INTO staAppProduktVersionenArtikel (IDAppProduktVersionArtikel, IDArtikel, Bezeichnung, ArtikelLink, ArtikelDatei, ArtikelExt, nAktiv) VALUES (@p1, @p1, @p2, @p3, @p4, 'pdf', 0)", strID, "Versionsartikel " & strID, "\" & strID & ".pdf", strID & ".pdf")
+            File.WriteAllBytes(Path.Combine(objServer.strDatenordner, strID & ".pdf"), bytA1)
+        Next
+        For Each strTabelle As String In {"pubRENBEDORAktuellStrasse", "pubRENBEDORAktuellSchiene"}
+            Ausfuehren(strServerDB, "INSERT INTO " & strTabelle & " (IDArtikel, Bezeichnung, ArtikelLink, ArtikelDatei, ArtikelExt, nAktiv) VALUES (@p1, @p2, @p3, @p4, 'pdf', 0)", strTabelle, "Aktuell " & strTabelle, "\" & strTabelle & ".pdf", strTabelle & ".pdf")
+            File.WriteAllBytes(Path.Combine(objServer.strDatenordner, strTabelle & ".pdf"), bytA1)
+        Next
 
         Using frm As New frmLokalWebUpdate With {.aktGeaendert = New clsGeaendert("", "", "", ""), .bolKeinDatenaufbau = True}
             frm.Show()
             Using objService As New RENBEDORService
                 Assert.True(frm.WebdatenEinzelAbgleichenSchreiben(objService, "", "AL1", Now, "Muster", "Wien", "EINZEL-KEY", "", ""))
             End Using
+            Assert.DoesNotContain("Fehler Datenschreiben", frm.strCopyTxtLogText)
+            Assert.Contains("Einzelbezug Produktversion Artikel Versionsartikel VA2 hinzugefügt", frm.strCopyTxtLogText)
+            Assert.Contains("Artikel Aktuell pubRENBEDORAktuellSchiene hinzugefügt", frm.strCopyTxtLogText)
         End Using
 
         Assert.Equal(bytA1, File.ReadAllBytes(Path.Combine(strLokal, "A1.pdf")))
         Assert.Equal(1, Lesen(Path.Combine(strLokal, "RENBEDOR3.fgd"), "SELECT * FROM staAppArtikel WHERE IDArtikel = 'A1'").Rows.Count)
+        Assert.Equal(2, Lesen(Path.Combine(strLokal, "RENBEDOR3.fgd"), "SELECT * FROM staAppProduktVersionenArtikel").Rows.Count)
+        Assert.Equal(1, Lesen(Path.Combine(strLokal, "RENBEDOR3.fgd"), "SELECT * FROM pubRENBEDORAktuellStrasse").Rows.Count)
         Assert.Equal(Today, CDate(Lesen(Path.Combine(strLokal, "RENBEDOR3.fgd"), "SELECT Aenderung FROM staAppLizenzen WHERE IDAppLizenzen = 'AL1'").Rows(0)(0)).Date)
     End Sub
 

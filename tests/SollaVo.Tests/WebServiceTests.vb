@@ -19,6 +19,7 @@ Public Class WebServiceTests
     Private ReadOnly strLokalOrdner As String = Path.Combine(strBasis, "Lokal")
     Private ReadOnly bytDokument() As Byte = System.Text.Encoding.ASCII.GetBytes("%PDF-1.4 Dokument A1 des Verlagsservers" & vbLf)
     Private ReadOnly objServer As Global.RENBEDORServer.clsRENBEDORServer
+    Private ReadOnly intPort As Integer
     Private ReadOnly objDomaene As AppDomain
     Private ReadOnly objDienst As clsDienstInDomaene
 
@@ -33,7 +34,6 @@ Public Class WebServiceTests
         Next
         ServerdatenFuellen()
 
-        Dim intPort As Integer
         Dim objFrei As New TcpListener(IPAddress.Loopback, 0)
         objFrei.Start()
         intPort = CType(objFrei.LocalEndpoint, IPEndPoint).Port
@@ -41,16 +41,27 @@ Public Class WebServiceTests
         objServer = New Global.RENBEDORServer.clsRENBEDORServer(strServerOrdner)
         objServer.Starten(intPort)
 
+        objDomaene = DomaeneAnlegen("http://127.0.0.1:" & intPort & "/RENBEDORService.asmx")
+        objDienst = DienstIn(objDomaene)
+    End Sub
+
+    ''' <summary>
+    ''' An AppDomain whose SollaVo.exe.config has RENBEDORServiceUrl set to strUrl.
+    ''' </summary>
+    Private Function DomaeneAnlegen(ByVal strUrl As String) As AppDomain
+        Dim strBin As String = AppDomain.CurrentDomain.BaseDirectory
         Dim objConfig As New Xml.XmlDocument
         objConfig.Load(Path.Combine(strBin, "SollaVo.exe.config"))
         CType(objConfig.SelectSingleNode("/configuration/appSettings/add[@key='" & RENBEDORService.strEinstellungUrl & "']"), Xml.XmlElement) _
-            .SetAttribute("value", "http://127.0.0.1:" & intPort & "/RENBEDORService.asmx")
-        Dim strConfig As String = Path.Combine(strBasis, "SollaVo.exe.config")
+            .SetAttribute("value", strUrl)
+        Dim strConfig As String = Path.Combine(strBasis, Guid.NewGuid().ToString("N") & ".config")
         objConfig.Save(strConfig)
+        Return AppDomain.CreateDomain("SollaVoWebService", Nothing, New AppDomainSetup With {.ApplicationBase = strBin, .ConfigurationFile = strConfig})
+    End Function
 
-        objDomaene = AppDomain.CreateDomain("SollaVoWebService", Nothing, New AppDomainSetup With {.ApplicationBase = strBin, .ConfigurationFile = strConfig})
-        objDienst = CType(objDomaene.CreateInstanceAndUnwrap(GetType(clsDienstInDomaene).Assembly.FullName, GetType(clsDienstInDomaene).FullName), clsDienstInDomaene)
-    End Sub
+    Private Shared Function DienstIn(ByVal objDomaene As AppDomain) As clsDienstInDomaene
+        Return CType(objDomaene.CreateInstanceAndUnwrap(GetType(clsDienstInDomaene).Assembly.FullName, GetType(clsDienstInDomaene).FullName), clsDienstInDomaene)
+    End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
         AppDomain.Unload(objDomaene)
@@ -119,6 +130,65 @@ Public Class WebServiceTests
 
         Assert.Contains("Es wird eine neue Softwareversion benötigt!", strLog)
         Assert.Equal(0, Lesen(Path.Combine(strLokalOrdner, "RENBEDOR2.fgd"), "SELECT IDArtikel FROM staProduktgruppenArtikelgruppenArtikel").Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub RENBEDORService_MitProxy_GehtDerAufrufUeberDenProxy()
+        ' A listener on 127.0.0.1 stands in as the proxy: it notes the request that comes and
+        ' refuses it. The service's address is a name, as the client bypasses the proxy for
+        ' local addresses.
+        LizenzEintragen()
+        Dim objProxy As New TcpListener(IPAddress.Loopback, 0)
+        objProxy.Start()
+        Dim strAnfrage As String = ""
+        Dim objAnnahme As Threading.Tasks.Task = Threading.Tasks.Task.Run(
+            Sub()
+                Using objVerbindung As TcpClient = objProxy.AcceptTcpClient()
+                    Dim objStrom As NetworkStream = objVerbindung.GetStream()
+                    Do Until strAnfrage.EndsWith(vbCrLf & vbCrLf)
+                        strAnfrage &= ChrW(objStrom.ReadByte())
+                    Loop
+                    Dim bytAntwort() As Byte = Text.Encoding.ASCII.GetBytes("HTTP/1.1 502 Bad Gateway" & vbCrLf & "Content-Length: 0" & vbCrLf & "Connection: close" & vbCrLf & vbCrLf)
+                    objStrom.Write(bytAntwort, 0, bytAntwort.Length)
+                End Using
+            End Sub)
+        Dim objProxyDomaene As AppDomain = DomaeneAnlegen("http://renbedor.test:" & intPort & "/RENBEDORService.asmx")
+        Try
+            DienstIn(objProxyDomaene).UpdateWebStartUeberProxy(strLokalOrdner, "127.0.0.1:" & CType(objProxy.LocalEndpoint, IPEndPoint).Port)
+            Assert.True(objAnnahme.Wait(10000))
+        Finally
+            objProxy.Stop()
+            AppDomain.Unload(objProxyDomaene)
+        End Try
+
+        Assert.StartsWith("POST http://renbedor.test:" & intPort & "/RENBEDORService.asmx ", strAnfrage)
+        Assert.Contains("SOAPAction: """ & RENBEDORService.strNamensraum & "UpdateProduktgruppenDaten""", strAnfrage)
+    End Sub
+
+    <Fact>
+    Public Sub WriteUpdateAppServerClient_SchreibtAlleVersionsartikelUndAktuellZeilen()
+        Dim strDB As String = Path.Combine(strServerOrdner, "RENBEDOR2.fgd")
+        For Each strID As String In {"V1", "V2"}
+            File.WriteAllBytes(Path.Combine(strServerOrdner, strID & ".pdf"), bytDokument)
+            Ausfuehren(strDB, "INSERT INTO staAppProduktVersionenArtikel (IDAppProduktVersionArtikel, IDAppProduktVersion, IDArtikel, Bezeichnung, ArtikelLink, ArtikelDatei, ArtikelExt, nAktiv) VALUES (@p0, @p1, @p0, @p2, @p3, @p4, @p5, @p6)",
+                       strID, "PV1", "Versionsartikel " & strID, "\" & strID & ".pdf", strID & ".pdf", "pdf", True)
+        Next
+        For Each strTabelle As String In {"pubRENBEDORAktuellStrasse", "pubRENBEDORAktuellSchiene"}
+            File.WriteAllBytes(Path.Combine(strServerOrdner, strTabelle & ".pdf"), bytDokument)
+            Ausfuehren(strDB, "INSERT INTO " & strTabelle & " (IDArtikel, Bezeichnung, ArtikelLink, ArtikelDatei, ArtikelExt, nAktiv) VALUES (@p0, @p1, @p2, @p3, @p4, @p5)",
+                       strTabelle, "Aktuell " & strTabelle, "\" & strTabelle & ".pdf", strTabelle & ".pdf", "pdf", True)
+        Next
+
+        Dim strMeldung As String = objDienst.EinzelDatenSchreiben(strLokalOrdner)
+
+        Assert.DoesNotContain("Fehler Datenschreiben", strMeldung)
+        Assert.Contains("Einzelbezug Produktversion Artikel Versionsartikel V1 hinzugefügt", strMeldung)
+        Assert.Contains("Einzelbezug Produktversion Artikel Versionsartikel V2 hinzugefügt", strMeldung)
+        Assert.Contains("Artikel Aktuell pubRENBEDORAktuellStrasse hinzugefügt", strMeldung)
+        Assert.Contains("Artikel Aktuell pubRENBEDORAktuellSchiene hinzugefügt", strMeldung)
+        Assert.Equal(2, Lesen(Path.Combine(strLokalOrdner, "RENBEDOR2.fgd"), "SELECT * FROM staAppProduktVersionenArtikel").Rows.Count)
+        Assert.Equal(bytDokument, File.ReadAllBytes(Path.Combine(strLokalOrdner, "V2.pdf")))
+        Assert.Equal(1, Lesen(Path.Combine(strLokalOrdner, "RENBEDOR2.fgd"), "SELECT * FROM pubRENBEDORAktuellSchiene").Rows.Count)
     End Sub
 
     Private Sub LizenzEintragen()
@@ -215,6 +285,39 @@ Public Class clsDienstInDomaene
         End If
         objService.Dispose()
         Return strMeldung
+    End Function
+
+    ''' <summary>
+    ''' J7 from UpdateServerDaten on, as GetWebdatenEinzel runs it after a passed CheckAppLizenz,
+    ''' with the subscription flag that a passed check sets (the RENBEDOR-aktuell tables).
+    ''' </summary>
+    Public Function EinzelDatenSchreiben(ByVal strDBPfad As String) As String
+        SollaVo.strSYSDBPfad = strDBPfad
+        SollaVo.SetConnectionString(strDBPfad)
+        SollaVo.bolSYSGueltigeAboLizenzVorhanden = True
+        Dim objService As New RENBEDORService()
+        Dim objDetail As UpdateWebDetail = objService.UpdateServerDaten("", Now, Now, strName, strOrt, strMachineID, strLizenzkey, strRegistrierkey, strFreischaltkey)
+        Dim dsUpdate As New DataSet
+        Dim strMeldung As String = SollaVo.MakeAppServerClientAbgleich(dsUpdate, objDetail.dsServerDaten)
+        If strMeldung = "YES" Then
+            strMeldung = ""
+            SollaVo.WriteUpdateAppServerClient(dsUpdate, strMeldung, objService, strName, strOrt, strMachineID, strLizenzkey, strRegistrierkey, strFreischaltkey)
+        End If
+        objService.Dispose()
+        Return strMeldung
+    End Function
+
+    ''' <summary>
+    ''' UpdateWebStart with the proxy values that GetProxydaten reads from Settings.xml: server,
+    ''' user and password, scheme 1 (Basic); returns its log text.
+    ''' </summary>
+    Public Function UpdateWebStartUeberProxy(ByVal strDBPfad As String, ByVal strProxy As String) As String
+        SollaVo.strSYSProxyServer = strProxy
+        SollaVo.strSYSProxyUser = "benutzer"
+        SollaVo.strSYSProxyPassword = "kennwort"
+        SollaVo.strSYSProxyDomain = ""
+        SollaVo.strSYSProxyAuthType = 1
+        Return UpdateWebStartLauf(strDBPfad)
     End Function
 
     ''' <summary>

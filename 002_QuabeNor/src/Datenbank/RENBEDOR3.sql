@@ -372,6 +372,7 @@ CREATE TABLE staAppProduktVersionenArtikel (
     IDAppProduktVersion                TEXT,
     IDArtikel                          TEXT,
     Sortierung                         INTEGER,
+    Bezeichnung                        TEXT,
     ArtikelLink                        TEXT,
     ArtikelDatei                       TEXT,
     ArtikelExt                         TEXT,
