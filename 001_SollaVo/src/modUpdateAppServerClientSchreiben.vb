@@ -1509,7 +1509,7 @@ Module modUpdateAppServerClientSchreiben
                 If datRowAktuell("upNeu") = True Then
 
                     Try
-                        strSQLCmd = "SELECT IDAppProduktVersionArtikel, IDAppProduktVersion, IDArtikel, Sortierung, ArtikelLink, ArtikelDatei, ArtikelExt, md5FGD, PDFSeiten, StartSeite, Ausgabedatum, AenderungsdatumIntern, Ausserkraftdatum, nAktiv"
+                        strSQLCmd = "SELECT IDAppProduktVersionArtikel, IDAppProduktVersion, IDArtikel, Sortierung, Bezeichnung, ArtikelLink, ArtikelDatei, ArtikelExt, md5FGD, PDFSeiten, StartSeite, Ausgabedatum, AenderungsdatumIntern, Ausserkraftdatum, nAktiv"
                         strSQLCmd = strSQLCmd & " FROM staAppProduktVersionenArtikel"
                         ' Only the schema of this result is needed for NewRow. Any row it returns
                         ' stays Unchanged.
@@ -1534,7 +1534,7 @@ Module modUpdateAppServerClientSchreiben
                     dtaAktuell.Rows.Add(datRowAktuellWrite)
 
                     'Definition des DataAdapters - SELECT und UPDATE-Kommandos 
-                    strSQLCmd = "SELECT IDAppProduktVersionArtikel, IDAppProduktVersion, IDArtikel, Sortierung, ArtikelLink, ArtikelDatei, ArtikelExt, md5FGD, PDFSeiten, StartSeite, Ausgabedatum, AenderungsdatumIntern, Ausserkraftdatum, nAktiv"
+                    strSQLCmd = "SELECT IDAppProduktVersionArtikel, IDAppProduktVersion, IDArtikel, Sortierung, Bezeichnung, ArtikelLink, ArtikelDatei, ArtikelExt, md5FGD, PDFSeiten, StartSeite, Ausgabedatum, AenderungsdatumIntern, Ausserkraftdatum, nAktiv"
                     strSQLCmd = strSQLCmd & " FROM staAppProduktVersionenArtikel"
                     myDataAdapter = New OleDb.OleDbDataAdapter(strSQLCmd, myConnData)
                     myCommandBuilder = New OleDb.OleDbCommandBuilder(myDataAdapter)
@@ -1553,7 +1553,7 @@ Module modUpdateAppServerClientSchreiben
                 Else
 
                     Try
-                        strSQLCmd = "SELECT IDAppProduktVersionArtikel, IDAppProduktVersion, IDArtikel, Sortierung, ArtikelLink, ArtikelDatei, ArtikelExt, md5FGD, PDFSeiten, StartSeite, Ausgabedatum, AenderungsdatumIntern, Ausserkraftdatum, nAktiv"
+                        strSQLCmd = "SELECT IDAppProduktVersionArtikel, IDAppProduktVersion, IDArtikel, Sortierung, Bezeichnung, ArtikelLink, ArtikelDatei, ArtikelExt, md5FGD, PDFSeiten, StartSeite, Ausgabedatum, AenderungsdatumIntern, Ausserkraftdatum, nAktiv"
                         strSQLCmd = strSQLCmd & " FROM staAppProduktVersionenArtikel"
                         strSQLCmd = strSQLCmd & " WHERE IDAppProduktVersionArtikel = ?"
                         myCommand = New OleDb.OleDbCommand(strSQLCmd, myConnData)
@@ -1584,7 +1584,7 @@ Module modUpdateAppServerClientSchreiben
                             datRowAktuellWrite.Delete()
 
                             'Definition des DataAdapters - SELECT und UPDATE-Kommandos 
-                            strSQLCmd = "SELECT IDAppProduktVersionArtikel, IDAppProduktVersion, IDArtikel, Sortierung, ArtikelLink, ArtikelDatei, ArtikelExt, md5FGD, PDFSeiten, StartSeite, Ausgabedatum, AenderungsdatumIntern, Ausserkraftdatum, nAktiv"
+                            strSQLCmd = "SELECT IDAppProduktVersionArtikel, IDAppProduktVersion, IDArtikel, Sortierung, Bezeichnung, ArtikelLink, ArtikelDatei, ArtikelExt, md5FGD, PDFSeiten, StartSeite, Ausgabedatum, AenderungsdatumIntern, Ausserkraftdatum, nAktiv"
                             strSQLCmd = strSQLCmd & " FROM staAppProduktVersionenArtikel"
                             myDataAdapter = New OleDb.OleDbDataAdapter(strSQLCmd, myConnData)
                             myCommandBuilder = New OleDb.OleDbCommandBuilder(myDataAdapter)
@@ -1623,7 +1623,7 @@ Module modUpdateAppServerClientSchreiben
                             datRowAktuellWrite.EndEdit()
 
                             'Definition des DataAdapters - SELECT und UPDATE-Kommandos 
-                            strSQLCmd = "SELECT IDAppProduktVersionArtikel, IDAppProduktVersion, IDArtikel, Sortierung, ArtikelLink, ArtikelDatei, ArtikelExt, md5FGD, PDFSeiten, StartSeite, Ausgabedatum, AenderungsdatumIntern, Ausserkraftdatum, nAktiv"
+                            strSQLCmd = "SELECT IDAppProduktVersionArtikel, IDAppProduktVersion, IDArtikel, Sortierung, Bezeichnung, ArtikelLink, ArtikelDatei, ArtikelExt, md5FGD, PDFSeiten, StartSeite, Ausgabedatum, AenderungsdatumIntern, Ausserkraftdatum, nAktiv"
                             strSQLCmd = strSQLCmd & " FROM staAppProduktVersionenArtikel"
                             myDataAdapter = New OleDb.OleDbDataAdapter(strSQLCmd, myConnData)
                             myCommandBuilder = New OleDb.OleDbCommandBuilder(myDataAdapter)

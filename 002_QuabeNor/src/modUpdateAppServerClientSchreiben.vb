@@ -1850,7 +1850,7 @@ Module modUpdateAppServerClientSchreiben
                 If row("upNeu") = True Then
                     Try
                         'Datenbestimmungsstring
-                        strStatement = "SELECT IDAppProduktVersionArtikel, IDAppProduktVersion, IDArtikel, Sortierung, ArtikelLink, ArtikelDatei, ArtikelExt, md5FGD, StartSeite, NullSeite, PDFSeiten, Ausgabedatum, AenderungsdatumIntern, Ausserkraftdatum, nAktiv"
+                        strStatement = "SELECT IDAppProduktVersionArtikel, IDAppProduktVersion, IDArtikel, Sortierung, Bezeichnung, ArtikelLink, ArtikelDatei, ArtikelExt, md5FGD, StartSeite, NullSeite, PDFSeiten, Ausgabedatum, AenderungsdatumIntern, Ausserkraftdatum, nAktiv"
                         strStatement = strStatement & " FROM staAppProduktVersionenArtikel"
                         ' IS NULL on the key gives the empty layout table for the new product
                         ' version article row.
@@ -1882,7 +1882,7 @@ Module modUpdateAppServerClientSchreiben
                     myTable.Rows.Add(myrow)
 
                     'Datenbestimmungsstring
-                    strStatement = "SELECT IDAppProduktVersionArtikel, IDAppProduktVersion, IDArtikel, Sortierung, ArtikelLink, ArtikelDatei, ArtikelExt, md5FGD, StartSeite, NullSeite, PDFSeiten, Ausgabedatum, AenderungsdatumIntern, Ausserkraftdatum, nAktiv"
+                    strStatement = "SELECT IDAppProduktVersionArtikel, IDAppProduktVersion, IDArtikel, Sortierung, Bezeichnung, ArtikelLink, ArtikelDatei, ArtikelExt, md5FGD, StartSeite, NullSeite, PDFSeiten, Ausgabedatum, AenderungsdatumIntern, Ausserkraftdatum, nAktiv"
                     strStatement = strStatement & " FROM staAppProduktVersionenArtikel"
 
                     'Befehlszeile Komplett
@@ -1904,7 +1904,7 @@ Module modUpdateAppServerClientSchreiben
                 Else
                     Try
                         'Datenbestimmungsstring
-                        strStatement = "SELECT IDAppProduktVersionArtikel, IDAppProduktVersion, IDArtikel, Sortierung, ArtikelLink, ArtikelDatei, ArtikelExt, md5FGD, StartSeite, NullSeite, PDFSeiten, Ausgabedatum, AenderungsdatumIntern, Ausserkraftdatum, nAktiv"
+                        strStatement = "SELECT IDAppProduktVersionArtikel, IDAppProduktVersion, IDArtikel, Sortierung, Bezeichnung, ArtikelLink, ArtikelDatei, ArtikelExt, md5FGD, StartSeite, NullSeite, PDFSeiten, Ausgabedatum, AenderungsdatumIntern, Ausserkraftdatum, nAktiv"
                         strStatement = strStatement & " FROM staAppProduktVersionenArtikel"
                         strStatement = strStatement & " WHERE IDAppProduktVersionArtikel = ?"
 
@@ -1938,7 +1938,7 @@ Module modUpdateAppServerClientSchreiben
                             myrow.Delete()
 
                             'Datenbestimmungsstring
-                            strStatement = "SELECT IDAppProduktVersionArtikel, IDAppProduktVersion, IDArtikel, Sortierung, ArtikelLink, ArtikelDatei, ArtikelExt, md5FGD, StartSeite, NullSeite, PDFSeiten, Ausgabedatum, AenderungsdatumIntern, Ausserkraftdatum, nAktiv"
+                            strStatement = "SELECT IDAppProduktVersionArtikel, IDAppProduktVersion, IDArtikel, Sortierung, Bezeichnung, ArtikelLink, ArtikelDatei, ArtikelExt, md5FGD, StartSeite, NullSeite, PDFSeiten, Ausgabedatum, AenderungsdatumIntern, Ausserkraftdatum, nAktiv"
                             strStatement = strStatement & " FROM staAppProduktVersionenArtikel"
                             'Befehlszeile Komplett
                             myDataAdapter = New OleDbDataAdapter(strStatement, myConnData)
@@ -1974,7 +1974,7 @@ Module modUpdateAppServerClientSchreiben
                             myrow.EndEdit()
 
                             'Datenbestimmungsstring
-                            strStatement = "SELECT IDAppProduktVersionArtikel, IDAppProduktVersion, IDArtikel, Sortierung, ArtikelLink, ArtikelDatei, ArtikelExt, md5FGD, StartSeite, NullSeite, PDFSeiten, Ausgabedatum, AenderungsdatumIntern, Ausserkraftdatum, nAktiv"
+                            strStatement = "SELECT IDAppProduktVersionArtikel, IDAppProduktVersion, IDArtikel, Sortierung, Bezeichnung, ArtikelLink, ArtikelDatei, ArtikelExt, md5FGD, StartSeite, NullSeite, PDFSeiten, Ausgabedatum, AenderungsdatumIntern, Ausserkraftdatum, nAktiv"
                             strStatement = strStatement & " FROM staAppProduktVersionenArtikel"
 
                             'Befehlszeile Komplett

@@ -236,10 +236,12 @@ Public Class UpdateTests
             frm.Show()
             Using objService As New RENBEDORService
                 Assert.True(frm.WebdatenEinzelAbgleichenSchreiben(objService, "", "AL1", Now, "Muster", "Wien", "EINZEL-KEY", "", ""))
+                Assert.DoesNotContain("Fehler Datenschreiben", frm.strCopyTxtLogText)
+                Assert.Contains("Einzelbezug Produktversion Artikel Versionsartikel VA2 hinzugefügt", frm.strCopyTxtLogText)
+                Assert.Contains("Artikel Aktuell pubRENBEDORAktuellSchiene hinzugefügt", frm.strCopyTxtLogText)
+                ' Die geschriebenen Zeilen gleichen denen des Servers: Der nächste Lauf findet nichts.
+                Assert.False(frm.WebdatenEinzelAbgleichenSchreiben(objService, "", "AL1", Now, "Muster", "Wien", "EINZEL-KEY", "", ""))
             End Using
-            Assert.DoesNotContain("Fehler Datenschreiben", frm.strCopyTxtLogText)
-            Assert.Contains("Einzelbezug Produktversion Artikel Versionsartikel VA2 hinzugefügt", frm.strCopyTxtLogText)
-            Assert.Contains("Artikel Aktuell pubRENBEDORAktuellSchiene hinzugefügt", frm.strCopyTxtLogText)
         End Using
 
         Assert.Equal(bytA1, File.ReadAllBytes(Path.Combine(strLokal, "A1.pdf")))

@@ -168,15 +168,16 @@ Public Class WebServiceTests
     <Fact>
     Public Sub WriteUpdateAppServerClient_SchreibtAlleVersionsartikelUndAktuellZeilen()
         Dim strDB As String = Path.Combine(strServerOrdner, "RENBEDOR2.fgd")
+        Dim strMD5 As String = BitConverter.ToString(System.Security.Cryptography.MD5.Create().ComputeHash(bytDokument)).Replace("-", "")
         For Each strID As String In {"V1", "V2"}
             File.WriteAllBytes(Path.Combine(strServerOrdner, strID & ".pdf"), bytDokument)
-            Ausfuehren(strDB, "INSERT INTO staAppProduktVersionenArtikel (IDAppProduktVersionArtikel, IDAppProduktVersion, IDArtikel, Bezeichnung, ArtikelLink, ArtikelDatei, ArtikelExt, nAktiv) VALUES (@p0, @p1, @p0, @p2, @p3, @p4, @p5, @p6)",
-                       strID, "PV1", "Versionsartikel " & strID, "\" & strID & ".pdf", strID & ".pdf", "pdf", True)
+            Ausfuehren(strDB, "INSERT INTO staAppProduktVersionenArtikel (IDAppProduktVersionArtikel, IDAppProduktVersion, IDArtikel, Bezeichnung, ArtikelLink, ArtikelDatei, ArtikelExt, md5FGD, nAktiv) VALUES (@p0, @p1, @p0, @p2, @p3, @p4, @p5, @p6, @p7)",
+                       strID, "PV1", "Versionsartikel " & strID, "\" & strID & ".pdf", strID & ".pdf", "pdf", strMD5, True)
         Next
         For Each strTabelle As String In {"pubRENBEDORAktuellStrasse", "pubRENBEDORAktuellSchiene"}
             File.WriteAllBytes(Path.Combine(strServerOrdner, strTabelle & ".pdf"), bytDokument)
-            Ausfuehren(strDB, "INSERT INTO " & strTabelle & " (IDArtikel, Bezeichnung, ArtikelLink, ArtikelDatei, ArtikelExt, nAktiv) VALUES (@p0, @p1, @p2, @p3, @p4, @p5)",
-                       strTabelle, "Aktuell " & strTabelle, "\" & strTabelle & ".pdf", strTabelle & ".pdf", "pdf", True)
+            Ausfuehren(strDB, "INSERT INTO " & strTabelle & " (IDArtikel, Bezeichnung, ArtikelLink, ArtikelDatei, ArtikelExt, md5FGD, nAktiv) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6)",
+                       strTabelle, "Aktuell " & strTabelle, "\" & strTabelle & ".pdf", strTabelle & ".pdf", "pdf", strMD5, True)
         Next
 
         Dim strMeldung As String = objDienst.EinzelDatenSchreiben(strLokalOrdner)
@@ -189,6 +190,8 @@ Public Class WebServiceTests
         Assert.Equal(2, Lesen(Path.Combine(strLokalOrdner, "RENBEDOR2.fgd"), "SELECT * FROM staAppProduktVersionenArtikel").Rows.Count)
         Assert.Equal(bytDokument, File.ReadAllBytes(Path.Combine(strLokalOrdner, "V2.pdf")))
         Assert.Equal(1, Lesen(Path.Combine(strLokalOrdner, "RENBEDOR2.fgd"), "SELECT * FROM pubRENBEDORAktuellSchiene").Rows.Count)
+        ' The written rows match the server's, so the next run finds nothing to update.
+        Assert.Equal("NO", objDienst.EinzelDatenSchreiben(strLokalOrdner))
     End Sub
 
     Private Sub LizenzEintragen()
