@@ -296,8 +296,15 @@ Namespace Infragistics.Win.UltraWinTabControl
             Next
         End Sub
 
+        ''' <summary>The pages take the new size at once, so the designer's anchored positions on them hold.</summary>
+        Protected Overrides Sub OnResize(ByVal e As EventArgs)
+            MyBase.OnResize(e)
+            UpdateTabSelection(False)
+        End Sub
+
         Protected Overrides Sub OnSelecting(ByVal e As TabControlCancelEventArgs)
-            If e.TabPage IsNot Nothing AndAlso Not e.TabPage.Enabled Then e.Cancel = True
+            ' The tab's own Enabled, not the page's, which is False too while the form is disabled.
+            If e.TabPage IsNot Nothing AndAlso Tabs.lstTabs.Any(Function(t) t.TabPage Is e.TabPage AndAlso Not t.Enabled) Then e.Cancel = True
             MyBase.OnSelecting(e)
         End Sub
 

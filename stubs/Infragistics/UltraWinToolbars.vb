@@ -749,6 +749,8 @@ Namespace Infragistics.Win.UltraWinToolbars
         ''' <summary>Shows the current state: selected and visible tabs and groups, captions, enabled, visible and checked tools.</summary>
         Friend Sub Darstellen()
             If Not bolAufgebaut Then Return
+            ' One layout of the ribbon row at the end: one per shown item would see every tab's tools at once and overflow them.
+            If tsGruppen IsNot Nothing Then tsGruppen.SuspendLayout()
             For Each tsiTool As ToolStripItem In lstElemente
                 Dim objShared As SharedProps = DirectCast(tsiTool.Tag, ToolBase).SharedProps
                 tsiTool.Text = If(objShared.Caption, DirectCast(tsiTool.Tag, ToolBase).Key)
@@ -767,7 +769,6 @@ Namespace Infragistics.Win.UltraWinToolbars
             If objAuswahl Is Nothing OrElse Not lstSichtbar.Contains(objAuswahl) Then objAuswahl = lstSichtbar.FirstOrDefault
             tsReiter.Visible = (objAuswahl IsNot Nothing)
             tsGruppen.Visible = (objAuswahl IsNot Nothing)
-            tsGruppen.SuspendLayout()
             For Each aktTab As RibbonTab In Ribbon.Tabs.lstTabs
                 aktTab.tsbReiter.Text = aktTab.Caption
                 aktTab.tsbReiter.Visible = aktTab.Visible
