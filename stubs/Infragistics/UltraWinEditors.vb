@@ -314,15 +314,16 @@ Namespace Infragistics.Win.UltraWinEditors
         End Sub
     End Class
 
-    ''' <summary>A set of option buttons, one RadioButton per entry of Items, one below the other.</summary>
+    ''' <summary>A set of option buttons, one RadioButton per entry of Items, one below the other, then in a new column where the height ends.</summary>
     Public Class UltraOptionSet
-        Inherits Panel
+        Inherits FlowLayoutPanel
         Implements ISupportInitialize
 
         Private enmBorderStyle As UIElementBorderStyle
         Private intAbstand As Integer
 
         Public Sub New()
+            FlowDirection = FlowDirection.TopDown
             Items = New ValueListItemsCollection(AddressOf KnoepfeAufbauen)
         End Sub
 
@@ -343,12 +344,10 @@ Namespace Infragistics.Win.UltraWinEditors
         Private Sub KnoepfeAufbauen()
             Dim objWert As Object = Value
             Controls.Clear()
-            Dim intY As Integer = 2
             For Each objEintrag As ValueListItem In Items.lstElemente
-                Dim rbKnopf As New RadioButton With {.Text = objEintrag.ToString, .Tag = objEintrag, .AutoSize = True, .Location = New Point(2, intY)}
+                Dim rbKnopf As New RadioButton With {.Text = objEintrag.ToString, .Tag = objEintrag, .AutoSize = True, .Margin = New Padding(2, 2, 8, intAbstand)}
                 AddHandler rbKnopf.CheckedChanged, Sub() If rbKnopf.Checked Then RaiseEvent ValueChanged(Me, EventArgs.Empty)
                 Controls.Add(rbKnopf)
-                intY += rbKnopf.PreferredSize.Height + intAbstand
             Next
             If objWert IsNot Nothing Then Value = objWert
         End Sub
