@@ -250,6 +250,24 @@ Namespace Infragistics.Win.UltraWinEditors
             RaiseEvent ValueChanged(Me, EventArgs.Empty)
         End Sub
 
+        ' Mono's binding selects the first row of a new list; the control shows no value until one is set.
+        Protected Overrides Sub OnDataSourceChanged(ByVal e As EventArgs)
+            MyBase.OnDataSourceChanged(e)
+            SelectedIndex = -1
+        End Sub
+
+        Protected Overrides Sub OnDisplayMemberChanged(ByVal e As EventArgs)
+            Dim intIndex As Integer = SelectedIndex
+            MyBase.OnDisplayMemberChanged(e)
+            SelectedIndex = intIndex
+        End Sub
+
+        Protected Overrides Sub OnBindingContextChanged(ByVal e As EventArgs)
+            Dim intIndex As Integer = SelectedIndex
+            MyBase.OnBindingContextChanged(e)
+            SelectedIndex = intIndex
+        End Sub
+
         Protected Overrides Sub OnSelectedIndexChanged(ByVal e As EventArgs)
             MyBase.OnSelectedIndexChanged(e)
             WertPruefen()
