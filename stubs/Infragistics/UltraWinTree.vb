@@ -370,6 +370,13 @@ Namespace Infragistics.Win.UltraWinTree
             End Try
         End Sub
 
+        ' Mono selects a clicked node after Click; the real tree has made it the active node before.
+        Protected Overrides Sub OnClick(ByVal e As EventArgs)
+            Dim objTreffer As TreeViewHitTestInfo = HitTest(PointToClient(MousePosition))
+            If objTreffer.Node IsNot Nothing AndAlso objTreffer.Location <> TreeViewHitTestLocations.PlusMinus Then SelectedNode = objTreffer.Node
+            MyBase.OnClick(e)
+        End Sub
+
         Protected Overrides Sub OnNodeMouseDoubleClick(ByVal e As TreeNodeMouseClickEventArgs)
             bolDoppelklick = True
             Try
