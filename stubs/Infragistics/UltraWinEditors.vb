@@ -140,12 +140,34 @@ Namespace Infragistics.Win.UltraWinEditors
         End Sub
     End Class
 
+    ''' <summary>Base of the combo editors: Mono's binding selects the first row of a new list; the real controls show no value until one is set.</summary>
+    Public MustInherit Class ComboOhneVorauswahl
+        Inherits ComboBox
+
+        Protected Overrides Sub OnDataSourceChanged(ByVal e As EventArgs)
+            MyBase.OnDataSourceChanged(e)
+            SelectedIndex = -1
+        End Sub
+
+        Protected Overrides Sub OnDisplayMemberChanged(ByVal e As EventArgs)
+            Dim intIndex As Integer = SelectedIndex
+            MyBase.OnDisplayMemberChanged(e)
+            SelectedIndex = intIndex
+        End Sub
+
+        Protected Overrides Sub OnBindingContextChanged(ByVal e As EventArgs)
+            Dim intIndex As Integer = SelectedIndex
+            MyBase.OnBindingContextChanged(e)
+            SelectedIndex = intIndex
+        End Sub
+    End Class
+
     ''' <summary>
     ''' A combo editor on the ComboBox. Items holds fixed entries (value and text); a DataSource
     ''' replaces them. Value is the selected entry's value, else the typed text.
     ''' </summary>
     Public Class UltraComboEditor
-        Inherits ComboBox
+        Inherits ComboOhneVorauswahl
         Implements ISupportInitialize
 
         Private objAppearance As Appearance
@@ -248,24 +270,6 @@ Namespace Infragistics.Win.UltraWinEditors
             If Object.Equals(objWert, objLetzterWert) Then Return
             objLetzterWert = objWert
             RaiseEvent ValueChanged(Me, EventArgs.Empty)
-        End Sub
-
-        ' Mono's binding selects the first row of a new list; the control shows no value until one is set.
-        Protected Overrides Sub OnDataSourceChanged(ByVal e As EventArgs)
-            MyBase.OnDataSourceChanged(e)
-            SelectedIndex = -1
-        End Sub
-
-        Protected Overrides Sub OnDisplayMemberChanged(ByVal e As EventArgs)
-            Dim intIndex As Integer = SelectedIndex
-            MyBase.OnDisplayMemberChanged(e)
-            SelectedIndex = intIndex
-        End Sub
-
-        Protected Overrides Sub OnBindingContextChanged(ByVal e As EventArgs)
-            Dim intIndex As Integer = SelectedIndex
-            MyBase.OnBindingContextChanged(e)
-            SelectedIndex = intIndex
         End Sub
 
         Protected Overrides Sub OnSelectedIndexChanged(ByVal e As EventArgs)

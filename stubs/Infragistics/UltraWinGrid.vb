@@ -757,7 +757,7 @@ Namespace Infragistics.Win.UltraWinGrid
     ''' rows; Value is the ValueMember value; with LimitToList a text that is no entry raises ItemNotInList.
     ''' </summary>
     Public Class UltraCombo
-        Inherits ComboBox
+        Inherits ComboOhneVorauswahl
         Implements ISupportInitialize
 
         Private objLetzterWert As Object
@@ -825,24 +825,6 @@ Namespace Infragistics.Win.UltraWinGrid
             If Object.Equals(objWert, objLetzterWert) Then Return
             objLetzterWert = objWert
             RaiseEvent ValueChanged(Me, EventArgs.Empty)
-        End Sub
-
-        ' Mono's binding selects the first row of a new list; the control shows no value until one is set.
-        Protected Overrides Sub OnDataSourceChanged(ByVal e As EventArgs)
-            MyBase.OnDataSourceChanged(e)
-            SelectedIndex = -1
-        End Sub
-
-        Protected Overrides Sub OnDisplayMemberChanged(ByVal e As EventArgs)
-            Dim intIndex As Integer = SelectedIndex
-            MyBase.OnDisplayMemberChanged(e)
-            SelectedIndex = intIndex
-        End Sub
-
-        Protected Overrides Sub OnBindingContextChanged(ByVal e As EventArgs)
-            Dim intIndex As Integer = SelectedIndex
-            MyBase.OnBindingContextChanged(e)
-            SelectedIndex = intIndex
         End Sub
 
         Protected Overrides Sub OnSelectedIndexChanged(ByVal e As EventArgs)
