@@ -201,106 +201,13 @@ Module modBaumKnoten
                     Select Case strStelle
                         Case "EB1"
                             aktTreeNode2 = aktTreeNode1.Nodes.Add(intAnzahl.ToString)
-
-                            With aktTreeNode2
-                                .Text = CStr(aktRow("Titel"))
-                                ' Tag "7" makes a double click open the entry as RTF instead of
-                                ' PDF. A withdrawn entry gets tag "7Ex", which matches no case and
-                                ' opens nothing.
-                                .Tag = "7"
-                                .DataKey = aktRow("IDStruktur")
-
-                                .Override.NodeDoubleClickAction = Infragistics.Win.UltraWinTree.NodeDoubleClickAction.None
-
-                                .Override.NodeAppearance.FontData.SizeInPoints = 8
-                                .Override.NodeAppearance.FontData.Bold = Infragistics.Win.DefaultableBoolean.[False]
-
-                                If IsDBNull(aktRow("neu")) = False Then
-                                    If aktRow("neu") = True Then
-                                        .Override.NodeAppearance.BackColor = Color.FromArgb(CType(CType(226, Byte), Integer), CType(CType(250, Byte), Integer), CType(CType(226, Byte), Integer))
-                                    End If
-                                End If
-
-                                If IsDBNull(aktRow("geaendert")) = False Then
-                                    If aktRow("geaendert") = True Then
-                                        .Override.NodeAppearance.BackColor = Color.FromArgb(CType(CType(226, Byte), Integer), CType(CType(226, Byte), Integer), CType(CType(250, Byte), Integer))
-                                    End If
-                                End If
-
-                                If IsDBNull(aktRow("geloescht")) = False Then
-                                    If aktRow("geloescht") = True Then
-                                        .Tag &= "Ex"
-                                        .Override.NodeAppearance.BackColor = Color.FromArgb(CType(CType(250, Byte), Integer), CType(CType(226, Byte), Integer), CType(CType(226, Byte), Integer))
-                                    End If
-                                End If
-
-                            End With
+                            EBKnotenSetzen(aktTreeNode2, aktRow)
                         Case "EB2"
                             aktTreeNode3 = aktTreeNode2.Nodes.Add(intAnzahl.ToString)
-
-                            With aktTreeNode3
-                                .Text = CStr(aktRow("Titel"))
-                                .Tag = "7"
-                                .DataKey = aktRow("IDStruktur")
-
-                                .Override.NodeDoubleClickAction = Infragistics.Win.UltraWinTree.NodeDoubleClickAction.None
-
-                                .Override.NodeAppearance.FontData.SizeInPoints = 8
-                                .Override.NodeAppearance.FontData.Bold = Infragistics.Win.DefaultableBoolean.[False]
-
-                                If IsDBNull(aktRow("neu")) = False Then
-                                    If aktRow("neu") = True Then
-                                        .Override.NodeAppearance.BackColor = Color.FromArgb(CType(CType(226, Byte), Integer), CType(CType(250, Byte), Integer), CType(CType(226, Byte), Integer))
-                                    End If
-                                End If
-
-                                If IsDBNull(aktRow("geaendert")) = False Then
-                                    If aktRow("geaendert") = True Then
-                                        .Override.NodeAppearance.BackColor = Color.FromArgb(CType(CType(226, Byte), Integer), CType(CType(226, Byte), Integer), CType(CType(250, Byte), Integer))
-                                    End If
-                                End If
-
-                                If IsDBNull(aktRow("geloescht")) = False Then
-                                    If aktRow("geloescht") = True Then
-                                        .Tag &= "Ex"
-                                        .Override.NodeAppearance.BackColor = Color.FromArgb(CType(CType(250, Byte), Integer), CType(CType(226, Byte), Integer), CType(CType(226, Byte), Integer))
-                                    End If
-                                End If
-
-                            End With
+                            EBKnotenSetzen(aktTreeNode3, aktRow)
                         Case "EB3"
                             aktTreeNode4 = aktTreeNode3.Nodes.Add(intAnzahl.ToString)
-
-                            With aktTreeNode4
-                                .Text = CStr(aktRow("Titel"))
-                                .Tag = "7"
-                                .DataKey = aktRow("IDStruktur")
-
-                                .Override.NodeDoubleClickAction = Infragistics.Win.UltraWinTree.NodeDoubleClickAction.None
-
-                                .Override.NodeAppearance.FontData.SizeInPoints = 8
-                                .Override.NodeAppearance.FontData.Bold = Infragistics.Win.DefaultableBoolean.[False]
-
-                                If IsDBNull(aktRow("neu")) = False Then
-                                    If aktRow("neu") = True Then
-                                        .Override.NodeAppearance.BackColor = Color.FromArgb(CType(CType(226, Byte), Integer), CType(CType(250, Byte), Integer), CType(CType(226, Byte), Integer))
-                                    End If
-                                End If
-
-                                If IsDBNull(aktRow("geaendert")) = False Then
-                                    If aktRow("geaendert") = True Then
-                                        .Override.NodeAppearance.BackColor = Color.FromArgb(CType(CType(226, Byte), Integer), CType(CType(226, Byte), Integer), CType(CType(250, Byte), Integer))
-                                    End If
-                                End If
-
-                                If IsDBNull(aktRow("geloescht")) = False Then
-                                    If aktRow("geloescht") = True Then
-                                        .Tag &= "Ex"
-                                        .Override.NodeAppearance.BackColor = Color.FromArgb(CType(CType(250, Byte), Integer), CType(CType(226, Byte), Integer), CType(CType(226, Byte), Integer))
-                                    End If
-                                End If
-
-                            End With
+                            EBKnotenSetzen(aktTreeNode4, aktRow)
                     End Select
             End Select
 
@@ -822,6 +729,46 @@ Module modBaumKnoten
 
         Next
 
+    End Sub
+
+    ''' <summary>
+    ''' Text, Tag "7" (RTF-Eintrag), Schrift und Farbe (neu/geändert/gelöscht) eines EB-Knotens.
+    ''' </summary>
+    Private Sub EBKnotenSetzen(ByVal aktTreeNode As Infragistics.Win.UltraWinTree.UltraTreeNode, ByVal aktRow As DataRow)
+
+        With aktTreeNode
+            .Text = CStr(aktRow("Titel"))
+            ' Tag "7" makes a double click open the entry as RTF instead of
+            ' PDF. A withdrawn entry gets tag "7Ex", which matches no case and
+            ' opens nothing.
+            .Tag = "7"
+            .DataKey = aktRow("IDStruktur")
+
+            .Override.NodeDoubleClickAction = Infragistics.Win.UltraWinTree.NodeDoubleClickAction.None
+
+            .Override.NodeAppearance.FontData.SizeInPoints = 8
+            .Override.NodeAppearance.FontData.Bold = Infragistics.Win.DefaultableBoolean.[False]
+
+            If IsDBNull(aktRow("neu")) = False Then
+                If aktRow("neu") = True Then
+                    .Override.NodeAppearance.BackColor = Color.FromArgb(CType(CType(226, Byte), Integer), CType(CType(250, Byte), Integer), CType(CType(226, Byte), Integer))
+                End If
+            End If
+
+            If IsDBNull(aktRow("geaendert")) = False Then
+                If aktRow("geaendert") = True Then
+                    .Override.NodeAppearance.BackColor = Color.FromArgb(CType(CType(226, Byte), Integer), CType(CType(226, Byte), Integer), CType(CType(250, Byte), Integer))
+                End If
+            End If
+
+            If IsDBNull(aktRow("geloescht")) = False Then
+                If aktRow("geloescht") = True Then
+                    .Tag &= "Ex"
+                    .Override.NodeAppearance.BackColor = Color.FromArgb(CType(CType(250, Byte), Integer), CType(CType(226, Byte), Integer), CType(CType(226, Byte), Integer))
+                End If
+            End If
+
+        End With
     End Sub
 
 End Module
