@@ -52,6 +52,8 @@ Public Class RENBEDORService
             Dim arrTyp() As String = {"Anonymous", "Basic", "Negotiate", "Ntlm", "Digest", "Sicily", "Dpa", "Msn", "External", "Kerberos"}
             Dim myCC As New System.Net.CredentialCache
             myCC.Add(New Uri(strProxy), If(strSYSProxyAuthType >= 0 AndAlso strSYSProxyAuthType <= 9, arrTyp(strSYSProxyAuthType), ""), New System.Net.NetworkCredential(strBenutzer, strSYSProxyPassword))
+            ' Mono asks the cache for the request's address, not the proxy's.
+            myCC.Add(New Uri(Me.Url), If(strSYSProxyAuthType >= 0 AndAlso strSYSProxyAuthType <= 9, arrTyp(strSYSProxyAuthType), ""), New System.Net.NetworkCredential(strBenutzer, strSYSProxyPassword))
             Me.Proxy = New System.Net.WebProxy(strProxy, True)
             Me.Proxy.Credentials = myCC
         End If

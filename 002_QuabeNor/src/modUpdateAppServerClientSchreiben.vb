@@ -281,10 +281,14 @@ Module modUpdateAppServerClientSchreiben
                     If Trim(strSYSProxyDomain) <> "" Then
                         Dim myCredentialCache As New CredentialCache()
                         myCredentialCache.Add(New Uri(strSYSProxyServer), strAuthType, New NetworkCredential(Trim(strSYSProxyDomain) & "\" & strSYSProxyUser, strSYSProxyPassword))
+                        ' Mono asks the cache for the request's address, not the proxy's.
+                        myCredentialCache.Add(request.RequestUri, strAuthType, New NetworkCredential(Trim(strSYSProxyDomain) & "\" & strSYSProxyUser, strSYSProxyPassword))
                         request.Proxy.Credentials = myCredentialCache
                     Else
                         Dim myCredentialCache As New CredentialCache()
                         myCredentialCache.Add(New Uri(strSYSProxyServer), strAuthType, New NetworkCredential(strSYSProxyUser, strSYSProxyPassword))
+                        ' Mono asks the cache for the request's address, not the proxy's.
+                        myCredentialCache.Add(request.RequestUri, strAuthType, New NetworkCredential(strSYSProxyUser, strSYSProxyPassword))
                         request.Proxy.Credentials = myCredentialCache
                     End If
                     ' Only requests through a configured proxy are forced to HTTP 1.0 without

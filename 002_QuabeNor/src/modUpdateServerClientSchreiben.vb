@@ -323,12 +323,16 @@ Module modUpdateServerClientSchreiben
             myCC.Add(New Uri(strSYSProxyServer), _
                      strType, _
                      New NetworkCredential(Trim(strSYSProxyDomain) & "\" & strSYSProxyUser, strSYSProxyPassword))
+            ' Mono asks the cache for the request's address, not the proxy's.
+            myCC.Add(httpReq.RequestUri, strType, New NetworkCredential(Trim(strSYSProxyDomain) & "\" & strSYSProxyUser, strSYSProxyPassword))
             httpReq.Proxy.Credentials = myCC
           Else
             Dim myCC As New CredentialCache
             myCC.Add(New Uri(strSYSProxyServer), _
                      strType, _
                      New NetworkCredential(strSYSProxyUser, strSYSProxyPassword))
+            ' Mono asks the cache for the request's address, not the proxy's.
+            myCC.Add(httpReq.RequestUri, strType, New NetworkCredential(strSYSProxyUser, strSYSProxyPassword))
             httpReq.Proxy.Credentials = myCC
           End If
 

@@ -46,6 +46,7 @@ Namespace C1.C1Report
         Private objDaten As New ReportDataSource
         Private objDruck As PrintDocument
         Private dicRTF As New Dictionary(Of String, String)
+        Private bolDrucker As Boolean
 
         ''' <summary>Raised before a section is laid out: once per page for header and footer, once per record for the detail.</summary>
         Public Event StartSection(ByVal sender As Object, ByVal e As ReportEventArgs)
@@ -153,6 +154,7 @@ Namespace C1.C1Report
                                               intSatz = 0
                                           End Sub
             AddHandler objNeu.PrintPage, Sub(sender As Object, e As PrintPageEventArgs)
+                                             bolDrucker = Not objNeu.PrintController.IsPreview
                                              intSatz = DruckeSeite(e, intSatz)
                                          End Sub
             Return objNeu
@@ -225,9 +227,11 @@ Namespace C1.C1Report
             Dim strText As String = Feldtext(objFeld)
             Dim dblBenoetigt As Double = 0
             If strText <> "" Then
-                Using objSchrift As Font = objFeld.Font.MakeFont
-                    dblBenoetigt = g.MeasureString(strText, objSchrift, CInt(objFeld.Width / 14.4)).Height * 14.4
+                Dim sngMass As Single = Texteinheit(g)
+                Using objSchrift As Font = objFeld.Font.MakeFont(sngMass)
+                    dblBenoetigt = g.MeasureString(strText, objSchrift, CInt(objFeld.Width / 14.4 * sngMass)).Height / sngMass * 14.4
                 End Using
+                g.PageUnit = GraphicsUnit.Display
             End If
             If objFeld.CanGrow And dblBenoetigt > objFeld.Height Then Return dblBenoetigt
             If objFeld.CanShrink And dblBenoetigt < objFeld.Height Then Return dblBenoetigt
@@ -245,7 +249,8 @@ Namespace C1.C1Report
                     End Using
                 End If
                 ' NoClip: on a printer Mono's Graphics has empty VisibleClipBounds, and clipped text would not print.
-                Using objSchrift As Font = objFeld.Font.MakeFont, objPinsel As New SolidBrush(objFeld.ForeColor), objFormat As New StringFormat(StringFormatFlags.NoClip)
+                Dim sngMass As Single = Texteinheit(g)
+                Using objSchrift As Font = objFeld.Font.MakeFont(sngMass), objPinsel As New SolidBrush(objFeld.ForeColor), objFormat As New StringFormat(StringFormatFlags.NoClip)
                     Select Case objFeld.Align
                         Case FieldAlignEnum.LeftTop
                             objFormat.LineAlignment = StringAlignment.Near
@@ -258,10 +263,23 @@ Namespace C1.C1Report
                         Case Else
                             objFormat.LineAlignment = StringAlignment.Center
                     End Select
-                    g.DrawString(Feldtext(objFeld), objSchrift, objPinsel, objFlaeche, objFormat)
+                    g.DrawString(Feldtext(objFeld), objSchrift, objPinsel, New RectangleF(objFlaeche.X * sngMass, objFlaeche.Y * sngMass, objFlaeche.Width * sngMass, objFlaeche.Height * sngMass), objFormat)
                 End Using
+                g.PageUnit = GraphicsUnit.Display
             Next
         End Sub
+
+        ''' <summary>
+        ''' On a printer, Mono's Graphics places text given in 1/100 inch 100/72 times too far right
+        ''' and down (shapes land right); given in points it lands where the preview shows it, but
+        ''' drawn 100/72 times too large. Sets the unit for the text and returns the factor for its
+        ''' positions and font size; the caller sets Display back.
+        ''' </summary>
+        Private Function Texteinheit(ByVal g As Graphics) As Single
+            If Not bolDrucker Then Return 1
+            g.PageUnit = GraphicsUnit.Point
+            Return 0.72F
+        End Function
 
         ''' <summary>The field's text: its column of the current record, or its Text; RTF as plain text.</summary>
         Private Function Feldtext(ByVal objFeld As Field) As String
@@ -356,12 +374,12 @@ Namespace C1.C1Report
         Public Property Italic As Boolean
         Public Property Strikethrough As Boolean
 
-        Friend Function MakeFont() As Font
+        Friend Function MakeFont(Optional ByVal sngMass As Single = 1) As Font
             Dim enmStil As FontStyle = FontStyle.Regular
             If Bold Then enmStil = enmStil Or FontStyle.Bold
             If Italic Then enmStil = enmStil Or FontStyle.Italic
             If Strikethrough Then enmStil = enmStil Or FontStyle.Strikeout
-            Return New Font(Name, CSng(Math.Max(1, Size)), enmStil, GraphicsUnit.Point)
+            Return New Font(Name, CSng(Math.Max(1, Size)) * sngMass, enmStil, GraphicsUnit.Point)
         End Function
     End Class
 

@@ -695,6 +695,12 @@ Namespace Infragistics.Win.UltraWinGrid
             LayoutPruefen()
         End Sub
 
+        ' Columns made again (e.g. when the form leaves its MDI parent) get the layout again.
+        Protected Overrides Sub OnColumnAdded(ByVal e As DataGridViewColumnEventArgs)
+            bolLayoutOffen = True
+            MyBase.OnColumnAdded(e)
+        End Sub
+
         Protected Overrides Sub OnDataBindingComplete(ByVal e As DataGridViewBindingCompleteEventArgs)
             MyBase.OnDataBindingComplete(e)
             LayoutPruefen()

@@ -279,6 +279,9 @@ Namespace Infragistics.Win.UltraWinTabControl
             Finally
                 bolAbgleich = False
             End Try
+            ' Mono keeps the selected index but does not show a page put back or moved under it
+            ' (TabPage's own Visible does nothing there, Control's does).
+            If MyBase.SelectedTab IsNot Nothing Then CType(MyBase.SelectedTab, Control).Visible = True
             GemeinsameVerschieben()
         End Sub
 

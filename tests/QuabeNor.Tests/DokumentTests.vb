@@ -364,11 +364,15 @@ Public Class DokumentTests
     <Fact>
     Public Sub FensterAusReader_BleibtAlsFreiesFenster()
         LizenzGueltig()
+        ' Eine Beilage zum Dokument: die Liste der Beilagen behält ihre drei Spalten.
+        modGlobals.dtProduktVersionenArtikel.Rows.Add("PA-1", strIDDokument, "A-1", 1, "", "Beilage.pdf", "pdf")
         Dim frm As frmPDF = DokumentOeffnen()
 
         Werkzeug(frm, "mnuAnzeigeAusReader").PerformClick()
         Pumpen()
 
+        Dim dgBeilagen As DataGridView = Steuerelement(Of DataGridView)(frm, "dgDokumenteZusatz")
+        Assert.Equal({"Dateiname", "Ausgabedatum", "Außerkraftdatum"}, dgBeilagen.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).Select(Function(c) c.HeaderText))
         Assert.Null(frm.MdiParent)
         Assert.False(frm.IsDisposed)
         Assert.True(frm.Visible)
@@ -609,7 +613,7 @@ Public Class DokumentTests
     End Sub
 
     ''' <summary>Die DataKeys aller Knoten eines Baums (UltraTree).</summary>
-    Private Shared Function BaumSchluessel(ByVal tv As TreeView) As List(Of String)
+    Friend Shared Function BaumSchluessel(ByVal tv As TreeView) As List(Of String)
         Dim lstSchluessel As New List(Of String)
         Dim stkKnoten As New Stack(Of TreeNode)(tv.Nodes.Cast(Of TreeNode))
         Do While stkKnoten.Count > 0

@@ -23,6 +23,7 @@ Public Class StartTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         If bytSettingsAlt Is Nothing Then File.Delete(strSettings) Else File.WriteAllBytes(strSettings, bytSettingsAlt)
+        ReaderZuruecksetzen()
         OrdnerLoeschen(strDaten)
     End Sub
 
@@ -49,6 +50,36 @@ Public Class StartTests
             Pumpen()
         End Using
         Assert.NotEqual("", New SettingsManager().Load(strSettings).ALLGEMEIN.Start)
+    End Sub
+
+    <Fact>
+    Public Sub Update_DatenNeuGeladen_ZeigtDenBaumDerGruppe()
+        Dim strDB As String = Path.Combine(strDaten, "RENBEDOR3.fgd")
+        Ausfuehren(strDB, "UPDATE vgProduktgruppe SET IDBaumArt = 1, NurArtikelgruppen = 0, Stichtag = 0, nAktiv = 0")
+        Ausfuehren(strDB, "INSERT INTO staProduktgruppenstruktur (IDProduktgruppenStruktur, IDProduktgruppe, NUMMER, IDArt, Titel, Sortierung, nAnzeigen, nAktiv) VALUES ('E1', 'PG-RVS', '03', 1, 'Brücken', 1, 0, 0), ('E2', 'PG-RVS', '03.01', 2, 'Planung', 1, 0, 0), ('S1', 'PG-RVS', '03.01.11', 4, 'Brückenbau', 1, 0, 0)")
+        Ausfuehren(strDB, "INSERT INTO staProduktVersionen (IDProduktVersion, IDProduktgruppenStruktur, Titel, Versionsnummer, Ausgabedatum, DateiLink, DateiDatei, DateiExt, nAktiv) VALUES ('V1', 'S1', 'Brückenbau', 1, '2024-01-01 00:00:00', '\V1.pdf', 'V1.pdf', 'pdf', 0)")
+        Dim strFehler As String = ""
+        Assert.True(modGetSetRegistry.RegDatenschreiben(strDaten, strDaten, "", "", "", strFehler), strFehler)
+
+        Using objMeldungen As New clsMeldungen(DialogResult.No)
+            Dim frm As New frmHaupt
+            frm.Show()
+            Pumpen(Function() modGlobals.bolSYSStartReady)
+            ' Nach einem Update löscht und lädt der Reader seine Daten neu (frmHaupt.7.vb).
+            Ausfuehren(strDB, "INSERT INTO staProduktgruppenstruktur (IDProduktgruppenStruktur, IDProduktgruppe, NUMMER, IDArt, Titel, Sortierung, nAnzeigen, nAktiv) VALUES ('S2', 'PG-RVS', '03.01.12', 4, 'Tunnelbau', 2, 0, 0)")
+            Ausfuehren(strDB, "INSERT INTO staProduktVersionen (IDProduktVersion, IDProduktgruppenStruktur, Titel, Versionsnummer, Ausgabedatum, DateiLink, DateiDatei, DateiExt, nAktiv) VALUES ('V2', 'S2', 'Tunnelbau', 1, '2024-01-01 00:00:00', '\V2.pdf', 'V2.pdf', 'pdf', 0)")
+            frm.Datenloeschen()
+            frm.HauptDatenladen(False)
+            Pumpen()
+
+            Dim tabMenu As Infragistics.Win.UltraWinTabControl.UltraTabControl = frm.Controls.Find("tabMenu", True).Single()
+            Dim tvRVS As Infragistics.Win.UltraWinTree.UltraTree = frm.Controls.Find("tvRVS", True).Single()
+            Assert.Equal("RVS", tabMenu.SelectedTab.Key)
+            Assert.True(tvRVS.Visible)
+            Assert.Contains("V2|V2.pdf", DokumentTests.BaumSchluessel(tvRVS))
+            frm.Close()
+            Pumpen()
+        End Using
     End Sub
 
 End Class

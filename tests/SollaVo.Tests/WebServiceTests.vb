@@ -134,23 +134,26 @@ Public Class WebServiceTests
 
     <Fact>
     Public Sub RENBEDORService_MitProxy_GehtDerAufrufUeberDenProxy()
-        ' A listener on 127.0.0.1 stands in as the proxy: it notes the request that comes and
-        ' refuses it. The service's address is a name, as the client bypasses the proxy for
-        ' local addresses.
+        ' A listener on 127.0.0.1 stands in as the proxy: it asks for Basic credentials, then notes
+        ' the request that comes with them and refuses it. The service's address is a name, as the
+        ' client bypasses the proxy for local addresses.
         LizenzEintragen()
         Dim objProxy As New TcpListener(IPAddress.Loopback, 0)
         objProxy.Start()
         Dim strAnfrage As String = ""
         Dim objAnnahme As Threading.Tasks.Task = Threading.Tasks.Task.Run(
             Sub()
-                Using objVerbindung As TcpClient = objProxy.AcceptTcpClient()
-                    Dim objStrom As NetworkStream = objVerbindung.GetStream()
-                    Do Until strAnfrage.EndsWith(vbCrLf & vbCrLf)
-                        strAnfrage &= ChrW(objStrom.ReadByte())
-                    Loop
-                    Dim bytAntwort() As Byte = Text.Encoding.ASCII.GetBytes("HTTP/1.1 502 Bad Gateway" & vbCrLf & "Content-Length: 0" & vbCrLf & "Connection: close" & vbCrLf & vbCrLf)
-                    objStrom.Write(bytAntwort, 0, bytAntwort.Length)
-                End Using
+                For Each strAntwort As String In {"407 Proxy Authentication Required" & vbCrLf & "Proxy-Authenticate: Basic realm=""proxy""", "502 Bad Gateway"}
+                    Using objVerbindung As TcpClient = objProxy.AcceptTcpClient()
+                        Dim objStrom As NetworkStream = objVerbindung.GetStream()
+                        strAnfrage = ""
+                        Do Until strAnfrage.EndsWith(vbCrLf & vbCrLf)
+                            strAnfrage &= ChrW(objStrom.ReadByte())
+                        Loop
+                        Dim bytAntwort() As Byte = Text.Encoding.ASCII.GetBytes("HTTP/1.1 " & strAntwort & vbCrLf & "Content-Length: 0" & vbCrLf & "Connection: close" & vbCrLf & vbCrLf)
+                        objStrom.Write(bytAntwort, 0, bytAntwort.Length)
+                    End Using
+                Next
             End Sub)
         Dim objProxyDomaene As AppDomain = DomaeneAnlegen("http://renbedor.test:" & intPort & "/RENBEDORService.asmx")
         Try
@@ -163,6 +166,7 @@ Public Class WebServiceTests
 
         Assert.StartsWith("POST http://renbedor.test:" & intPort & "/RENBEDORService.asmx ", strAnfrage)
         Assert.Contains("SOAPAction: """ & RENBEDORService.strNamensraum & "UpdateProduktgruppenDaten""", strAnfrage)
+        Assert.Contains("Proxy-Authorization: Basic " & Convert.ToBase64String(Text.Encoding.ASCII.GetBytes("benutzer:kennwort")), strAnfrage)
     End Sub
 
     <Fact>
