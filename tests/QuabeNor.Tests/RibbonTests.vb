@@ -162,6 +162,22 @@ Public Class RibbonTests
         Return Text.RegularExpressions.Regex.Matches(strListe, "^\S+-(\d+)\s", Text.RegularExpressions.RegexOptions.Multiline).Cast(Of Text.RegularExpressions.Match).Select(Function(m) CInt(m.Groups(1).Value)).DefaultIfEmpty(0).Max()
     End Function
 
+    ''' <summary>Die Wörter der PDF, die cups-pdf für den Auftrag schreibt, mit ihrer linken Kante in Punkt (pdftotext -bbox).</summary>
+    Private Shared Function GedruckteWoerter(ByVal intAuftrag As Integer) As List(Of KeyValuePair(Of String, Double))
+        Dim strOrdner As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
+        Dim strText As String = ""
+        Dim datEnde As Date = Now.AddSeconds(30)
+        Do While Now < datEnde And Not strText.Contains("</doc>")
+            Threading.Thread.Sleep(500)
+            Dim strPDF As String = If(Directory.Exists(strOrdner), Directory.GetFiles(strOrdner, "*job_" & intAuftrag & ".pdf").FirstOrDefault(), Nothing)
+            If strPDF Is Nothing Then Continue Do
+            Dim objText As Process = Process.Start(New ProcessStartInfo("pdftotext", "-bbox """ & strPDF & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
+            strText = objText.StandardOutput.ReadToEnd()
+            objText.WaitForExit()
+        Loop
+        Return Text.RegularExpressions.Regex.Matches(strText, "<word xMin=""([\d.]+)""[^>]*>([^<]*)</word>").Cast(Of Text.RegularExpressions.Match).Select(Function(m) New KeyValuePair(Of String, Double)(m.Groups(2).Value, Double.Parse(m.Groups(1).Value, Globalization.CultureInfo.InvariantCulture))).ToList()
+    End Function
+
     Private Shared Function Modus(ByVal strPfad As String) As String
         Dim objStat As Process = Process.Start(New ProcessStartInfo("stat", "-c %a """ & strPfad & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
         Dim strModus As String = objStat.StandardOutput.ReadToEnd().Trim()
@@ -261,7 +277,11 @@ Public Class RibbonTests
         objBericht.DataSource.Recordset = dvDruck
 
         Dim intSeiten As Integer = 0
-        AddHandler objBericht.Document.PrintPage, Sub() intSeiten += 1
+        Dim intRandLinks As Integer = 0
+        AddHandler objBericht.Document.PrintPage, Sub(sender As Object, e As Drawing.Printing.PrintPageEventArgs)
+                                                      intSeiten += 1
+                                                      intRandLinks = e.MarginBounds.Left
+                                                  End Sub
         Dim bolDokument As Boolean = False
         Dim intAuftragVorher As Integer = LetzterDruckauftrag()
         Using frmVorschau As New frmPrint
@@ -281,6 +301,12 @@ Public Class RibbonTests
         Assert.True(intSeiten > 0)
         Assert.True(LetzterDruckauftrag() > intAuftragVorher, "Kein Auftrag in der CUPS-Warteschlange.")
         Assert.Equal(2, dvDruck.Count)
+        ' Auf dem Papier (cups-pdf) steht die Nummer dort, wo die Vorschau sie zeigt: Rand plus linke
+        ' Kante ihres Felds, von 1/100 Zoll in Punkt.
+        Dim lstWoerter As List(Of KeyValuePair(Of String, Double)) = GedruckteWoerter(LetzterDruckauftrag())
+        Dim dblLinks As Double = (intRandLinks + objBericht.Fields("txtNUMMERGesamt").Left / 14.4) * 0.72
+        Assert.Contains(lstWoerter, Function(w) w.Key.Contains("Tunnelbau"))
+        Assert.InRange(lstWoerter.First(Function(w) w.Key.StartsWith("03.01.11")).Value, dblLinks - 2, dblLinks + 2)
         Assert.StartsWith("RVS 03.01.11 Brückenbau", CStr(dvDruck(0)("TitelGesamt")))
     End Sub
 

@@ -217,6 +217,39 @@ Public Class UpdateTests
     End Sub
 
     <Fact>
+    Public Sub WebUpdate_UeberProxyMitAnmeldung_LaedtDasDokument()
+        Dim strLokal As String = LokalerOrdner()
+        ServerStarten()
+        bolSYSGueltigeAboLizenzVorhanden = True
+        ' Der Server unter einem Namen (lokale Adressen gehen am Proxy vorbei), der Proxy verlangt Basic.
+        Dim intServerPort As Integer = New Uri(strSYSUpdateGetFile).Port
+        ServiceAdresseSetzen("http://renbedor.test:" & intServerPort & "/RENBEDORService.asmx")
+        strSYSUpdateGetFile = "http://renbedor.test:" & intServerPort & "/Service3/getit.aspx"
+        Dim lstWeitergereicht As New List(Of String)
+        Dim objProxy As TcpListener = ProxyStarten(intServerPort, lstWeitergereicht)
+        strSYSProxyServer = "127.0.0.1:" & CType(objProxy.LocalEndpoint, IPEndPoint).Port
+        strSYSProxyUser = "benutzer"
+        strSYSProxyPassword = "kennwort"
+        strSYSProxyDomain = ""
+        strSYSProxyAuthType = 1
+        Try
+            Using frm As New frmLokalWebUpdate With {.aktGeaendert = New clsGeaendert("", "", "", ""), .bolKeinDatenaufbau = True}
+                frm.Show()
+                Using objService As New RENBEDORService
+                    Assert.True(frm.WebdatenAbgleichenSchreiben(objService, "", "L1", "PG1", Now, GetLetzterStichtag(Now), "Muster", "Wien", "KEY", "", "", False))
+                End Using
+            End Using
+        Finally
+            objProxy.Stop()
+            strSYSProxyServer = ""
+        End Try
+
+        Assert.Equal(bytV4, File.ReadAllBytes(Path.Combine(strLokal, "V4.pdf")))
+        Assert.Contains(lstWeitergereicht, Function(z) z.StartsWith("POST http://renbedor.test:" & intServerPort & "/Service3/getit.aspx "))
+        Assert.Contains(lstWeitergereicht, Function(z) z.StartsWith("POST http://renbedor.test:" & intServerPort & "/RENBEDORService.asmx "))
+    End Sub
+
+    <Fact>
     Public Sub WebUpdate_EinzelbezugHinterDerLizenzpruefung_LaedtDokumentUndTraegtDasDatumEin()
         Dim strLokal As String = LokalerOrdner()
         ServerStarten()
@@ -487,6 +520,67 @@ Public Class UpdateTests
         Using objErst As New RENBEDORService
         End Using
         GetType(RENBEDORService).GetField("strEinstellungWert", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, strUrl)
+    End Sub
+
+    ''' <summary>
+    ''' Ein Proxy auf 127.0.0.1: ohne die Basic-Anmeldung "benutzer:kennwort" antwortet er 407, mit
+    ''' ihr reicht er die Anfrage an den Ersatz-Server weiter und merkt sich ihre erste Zeile.
+    ''' </summary>
+    Private Shared Function ProxyStarten(ByVal intServerPort As Integer, ByVal lstWeitergereicht As List(Of String)) As TcpListener
+        Dim objProxy As New TcpListener(IPAddress.Loopback, 0)
+        objProxy.Start()
+        Threading.Tasks.Task.Run(Sub()
+                                     Do
+                                         Dim objClient As TcpClient
+                                         Try
+                                             objClient = objProxy.AcceptTcpClient()
+                                         Catch ex As SocketException
+                                             Exit Do
+                                         End Try
+                                         Threading.Tasks.Task.Run(Sub() ProxyAnfrage(objClient, intServerPort, lstWeitergereicht))
+                                     Loop
+                                 End Sub)
+        Return objProxy
+    End Function
+
+    Private Shared Sub ProxyAnfrage(ByVal objClient As TcpClient, ByVal intServerPort As Integer, ByVal lstWeitergereicht As List(Of String))
+        Using objClient
+            Dim objStrom As NetworkStream = objClient.GetStream()
+            Dim strKopf As String = ""
+            Do Until strKopf.EndsWith(vbCrLf & vbCrLf)
+                Dim intZeichen As Integer = objStrom.ReadByte()
+                If intZeichen < 0 Then Return
+                strKopf &= ChrW(intZeichen)
+            Loop
+            Dim arrZeilen() As String = strKopf.TrimEnd().Split({vbCrLf}, StringSplitOptions.None)
+            If Not arrZeilen.Contains("Proxy-Authorization: Basic " & Convert.ToBase64String(Text.Encoding.ASCII.GetBytes("benutzer:kennwort"))) Then
+                Dim bytAntwort() As Byte = Text.Encoding.ASCII.GetBytes("HTTP/1.1 407 Proxy Authentication Required" & vbCrLf & "Proxy-Authenticate: Basic realm=""proxy""" & vbCrLf & "Content-Length: 0" & vbCrLf & "Connection: close" & vbCrLf & vbCrLf)
+                objStrom.Write(bytAntwort, 0, bytAntwort.Length)
+                Return
+            End If
+            SyncLock lstWeitergereicht
+                lstWeitergereicht.Add(arrZeilen(0))
+            End SyncLock
+            ' Weiter als HTTP/1.0 (der Server schließt nach der Antwort) mit Pfad statt Adresse.
+            Dim arrAnfrage() As String = arrZeilen(0).Split(" "c)
+            Dim strWeiter As String = arrAnfrage(0) & " " & New Uri(arrAnfrage(1)).PathAndQuery & " HTTP/1.0" & vbCrLf & "Host: 127.0.0.1:" & intServerPort & vbCrLf
+            For Each strZeile As String In arrZeilen.Skip(1).Where(Function(z) Not (z.StartsWith("Proxy-") Or z.StartsWith("Host:") Or z.StartsWith("Connection:") Or z.StartsWith("Expect:")))
+                strWeiter &= strZeile & vbCrLf
+            Next
+            Dim intLaenge As Integer = arrZeilen.Where(Function(z) z.StartsWith("Content-Length:")).Select(Function(z) CInt(z.Substring(15))).FirstOrDefault()
+            Dim bytInhalt(intLaenge - 1) As Byte
+            Dim intGelesen As Integer = 0
+            Do While intGelesen < intLaenge
+                intGelesen += objStrom.Read(bytInhalt, intGelesen, intLaenge - intGelesen)
+            Loop
+            Using objServer As New TcpClient("127.0.0.1", intServerPort)
+                Dim objZiel As NetworkStream = objServer.GetStream()
+                Dim bytKopf() As Byte = Text.Encoding.ASCII.GetBytes(strWeiter & vbCrLf)
+                objZiel.Write(bytKopf, 0, bytKopf.Length)
+                objZiel.Write(bytInhalt, 0, intLaenge)
+                objZiel.CopyTo(objStrom)
+            End Using
+        End Using
     End Sub
 
     Private Shared Function FreierPort() As Integer
