@@ -164,7 +164,7 @@ Public Class RibbonTests
 
     ''' <summary>Die Wörter der PDF, die cups-pdf für den Auftrag schreibt, mit ihrer linken Kante in Punkt (pdftotext -bbox).</summary>
     Private Shared Function GedruckteWoerter(ByVal intAuftrag As Integer) As List(Of KeyValuePair(Of String, Double))
-        Dim strOrdner As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
+        Dim strOrdner As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
         Dim strText As String = ""
         Dim datEnde As Date = Now.AddSeconds(30)
         Do While Now < datEnde And Not strText.Contains("</doc>")

@@ -27,15 +27,20 @@ Public Class StartTests
         OrdnerLoeschen(strDaten)
     End Sub
 
-    <Fact>
-    Public Sub Start_AufDatenordner_FuelltBaeumeUndSpeichertFensterlage()
+    ''' <summary>Trägt den Datenordner ein und startet den Reader darauf, wie beim Programmstart.</summary>
+    Private Function ReaderStarten() As frmHaupt
         Dim strFehler As String = ""
         Assert.True(modGetSetRegistry.RegDatenschreiben(strDaten, strDaten, "", "", "", strFehler), strFehler)
+        Dim frm As New frmHaupt
+        frm.Show()
+        Pumpen(Function() modGlobals.bolSYSStartReady)
+        Return frm
+    End Function
 
+    <Fact>
+    Public Sub Start_AufDatenordner_FuelltBaeumeUndSpeichertFensterlage()
         Using objMeldungen As New clsMeldungen(DialogResult.No)
-            Dim frm As New frmHaupt
-            frm.Show()
-            Pumpen(Function() modGlobals.bolSYSStartReady)
+            Dim frm As frmHaupt = ReaderStarten()
             Assert.True(modGlobals.bolSYSStartReady)
             ' MakeStart hat alle Tabellen der frischen Datenbank gelesen (eine fehlgeschlagene
             ' Abfrage käme als Meldung); die Meldungen sind die Ablehnung der Abo-Lizenz.
@@ -58,13 +63,8 @@ Public Class StartTests
         Ausfuehren(strDB, "UPDATE vgProduktgruppe SET IDBaumArt = 1, NurArtikelgruppen = 0, Stichtag = 0, nAktiv = 0")
         Ausfuehren(strDB, "INSERT INTO staProduktgruppenstruktur (IDProduktgruppenStruktur, IDProduktgruppe, NUMMER, IDArt, Titel, Sortierung, nAnzeigen, nAktiv) VALUES ('E1', 'PG-RVS', '03', 1, 'Brücken', 1, 0, 0), ('E2', 'PG-RVS', '03.01', 2, 'Planung', 1, 0, 0), ('S1', 'PG-RVS', '03.01.11', 4, 'Brückenbau', 1, 0, 0)")
         Ausfuehren(strDB, "INSERT INTO staProduktVersionen (IDProduktVersion, IDProduktgruppenStruktur, Titel, Versionsnummer, Ausgabedatum, DateiLink, DateiDatei, DateiExt, nAktiv) VALUES ('V1', 'S1', 'Brückenbau', 1, '2024-01-01 00:00:00', '\V1.pdf', 'V1.pdf', 'pdf', 0)")
-        Dim strFehler As String = ""
-        Assert.True(modGetSetRegistry.RegDatenschreiben(strDaten, strDaten, "", "", "", strFehler), strFehler)
-
         Using objMeldungen As New clsMeldungen(DialogResult.No)
-            Dim frm As New frmHaupt
-            frm.Show()
-            Pumpen(Function() modGlobals.bolSYSStartReady)
+            Dim frm As frmHaupt = ReaderStarten()
             ' Nach einem Update löscht und lädt der Reader seine Daten neu (frmHaupt.7.vb).
             Ausfuehren(strDB, "INSERT INTO staProduktgruppenstruktur (IDProduktgruppenStruktur, IDProduktgruppe, NUMMER, IDArt, Titel, Sortierung, nAnzeigen, nAktiv) VALUES ('S2', 'PG-RVS', '03.01.12', 4, 'Tunnelbau', 2, 0, 0)")
             Ausfuehren(strDB, "INSERT INTO staProduktVersionen (IDProduktVersion, IDProduktgruppenStruktur, Titel, Versionsnummer, Ausgabedatum, DateiLink, DateiDatei, DateiExt, nAktiv) VALUES ('V2', 'S2', 'Tunnelbau', 1, '2024-01-01 00:00:00', '\V2.pdf', 'V2.pdf', 'pdf', 0)")
