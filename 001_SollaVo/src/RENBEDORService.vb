@@ -50,10 +50,12 @@ Public Class RENBEDORService
             Dim strBenutzer As String = strSYSProxyUser
             If Trim(strSYSProxyDomain) <> "" Then strBenutzer = Trim(strSYSProxyDomain) & "\" & strSYSProxyUser
             Dim arrTyp() As String = {"Anonymous", "Basic", "Negotiate", "Ntlm", "Digest", "Sicily", "Dpa", "Msn", "External", "Kerberos"}
+            Dim strTyp As String = If(strSYSProxyAuthType >= 0 AndAlso strSYSProxyAuthType <= 9, arrTyp(strSYSProxyAuthType), "")
+            Dim objAnmeldung As New System.Net.NetworkCredential(strBenutzer, strSYSProxyPassword)
             Dim myCC As New System.Net.CredentialCache
-            myCC.Add(New Uri(strProxy), If(strSYSProxyAuthType >= 0 AndAlso strSYSProxyAuthType <= 9, arrTyp(strSYSProxyAuthType), ""), New System.Net.NetworkCredential(strBenutzer, strSYSProxyPassword))
+            myCC.Add(New Uri(strProxy), strTyp, objAnmeldung)
             ' Mono asks the cache for the request's address, not the proxy's.
-            myCC.Add(New Uri(Me.Url), If(strSYSProxyAuthType >= 0 AndAlso strSYSProxyAuthType <= 9, arrTyp(strSYSProxyAuthType), ""), New System.Net.NetworkCredential(strBenutzer, strSYSProxyPassword))
+            myCC.Add(New Uri(Me.Url), strTyp, objAnmeldung)
             Me.Proxy = New System.Net.WebProxy(strProxy, True)
             Me.Proxy.Credentials = myCC
         End If
