@@ -61,6 +61,7 @@ Public Class frmInhalt
                     Me.Refresh()
                 End Try
         End Select
+        frmPDF_Resize(Me, EventArgs.Empty)
     End Sub
 
     Public Sub New()

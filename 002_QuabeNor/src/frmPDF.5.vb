@@ -518,6 +518,7 @@ Partial Public Class frmPDF
                     Me.Refresh()
                 Catch ex As Exception
                 End Try
+                frmPDF_Resize(Me, EventArgs.Empty)
 
             Case "mnuAnzeigeAusReader"
                 Try
@@ -537,6 +538,7 @@ Partial Public Class frmPDF
                     Me.ResumeLayout()
                     Me.Refresh()
                 End Try
+                frmPDF_Resize(Me, EventArgs.Empty)
 
         End Select
     End Sub

@@ -431,6 +431,7 @@ Partial Public Class frmPDFWB
                 Catch ex As Exception
 
                 End Try
+                frmPDF_Resize(Me, EventArgs.Empty)
 
 
             Case "mnuAnzeigeAusReader"
@@ -463,6 +464,7 @@ Partial Public Class frmPDFWB
                     Me.ResumeLayout()
                     Me.Refresh()
                 End Try
+                frmPDF_Resize(Me, EventArgs.Empty)
 
 
         End Select

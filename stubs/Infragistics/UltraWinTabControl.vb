@@ -279,9 +279,11 @@ Namespace Infragistics.Win.UltraWinTabControl
             Finally
                 bolAbgleich = False
             End Try
-            ' Mono keeps the selected index but does not show a page put back or moved under it
-            ' (TabPage's own Visible does nothing there, Control's does).
-            If MyBase.SelectedTab IsNot Nothing Then CType(MyBase.SelectedTab, Control).Visible = True
+            ' Mono keeps the selected index but neither shows the page now under it nor hides the
+            ' pages that passed through it (TabPage's own Visible does nothing there, Control's does).
+            For Each tpSeite As TabPage In TabPages
+                CType(tpSeite, Control).Visible = tpSeite Is MyBase.SelectedTab
+            Next
             GemeinsameVerschieben()
         End Sub
 

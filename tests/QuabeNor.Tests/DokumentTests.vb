@@ -379,8 +379,13 @@ Public Class DokumentTests
         Assert.Empty(frmEltern.MdiChildren)
         Assert.False(frmEltern.IsDisposed)
         Assert.Contains("Deckblatt", Seitentext(frm))
-        ' Das freie Fenster lässt sich verschieben, in der Größe ändern und schließen.
+        ' Das freie Fenster bietet gleich "Fenster in Reader" an; es lässt sich verschieben und in
+        ' der Größe ändern, zurück in den Reader holen und schließen.
+        Assert.Equal({True, False}, {Werkzeug(frm, "mnuAnzeigeInReader").Available, Werkzeug(frm, "mnuAnzeigeAusReader").Available})
         frm.SetBounds(20, 20, 700, 500)
+        Werkzeug(frm, "mnuAnzeigeInReader").PerformClick()
+        Assert.Same(modGlobals.aktfrmHaupt, frm.MdiParent)
+        Assert.Equal({False, True}, {Werkzeug(frm, "mnuAnzeigeInReader").Available, Werkzeug(frm, "mnuAnzeigeAusReader").Available})
         frm.Close()
         Assert.True(frm.IsDisposed)
     End Sub
@@ -409,6 +414,10 @@ Public Class DokumentTests
         cmbBegriffe.Text = "Bodenmechanik"
         Steuerelement(Of Button)(frm, "butBegriffSuchen").PerformClick()
         Assert.Equal("Begriffe: 1", Steuerelement(Of Label)(frm, "lblDatensätze").Text)
+
+        ' Aus dem Reader genommen bietet der Viewer gleich "Fenster in Reader" an.
+        Werkzeug(frm, "mnuAnzeigeAusReader").PerformClick()
+        Assert.Equal({True, False}, {Werkzeug(frm, "mnuAnzeigeInReader").Available, Werkzeug(frm, "mnuAnzeigeAusReader").Available})
     End Sub
 
     <Fact>
@@ -585,7 +594,7 @@ Public Class DokumentTests
     End Function
 
     ''' <summary>Das Element des Menübands mit diesem Werkzeug-Schlüssel.</summary>
-    Private Shared Function Werkzeug(ByVal frm As Form, ByVal strKey As String) As ToolStripItem
+    Friend Shared Function Werkzeug(ByVal frm As Form, ByVal strKey As String) As ToolStripItem
         Dim lstElemente As New List(Of ToolStripItem)
         Dim fncSammeln As Action(Of ToolStripItemCollection) = Nothing
         fncSammeln = Sub(colItems)

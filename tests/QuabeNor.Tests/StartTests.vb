@@ -77,6 +77,13 @@ Public Class StartTests
             Assert.Equal("RVS", tabMenu.SelectedTab.Key)
             Assert.True(tvRVS.Visible)
             Assert.Contains("V2|V2.pdf", DokumentTests.BaumSchluessel(tvRVS))
+            ' Nur die Seite des gewählten Reiters ist zu sehen, auch nach einem Klick auf einen anderen.
+            Assert.Equal({tabMenu.Tabs("RVS").TabPage}, tabMenu.TabPages.Cast(Of TabPage).Where(Function(p) p.Visible))
+            For intIndex As Integer = tabMenu.TabPages.Count - 1 To 0 Step -1
+                tabMenu.SelectedIndex = intIndex
+                Pumpen()
+                Assert.Equal({tabMenu.TabPages(intIndex)}, tabMenu.TabPages.Cast(Of TabPage).Where(Function(p) p.Visible))
+            Next
             frm.Close()
             Pumpen()
         End Using

@@ -203,6 +203,11 @@ Public Class SuchenTests
         Assert.Contains("03.01 Allgemeines", lstTexte)
         Assert.Contains("03.01.11 Brückenbau (" & strJanuar & ")", lstTexte)
         Assert.Contains("03.01.12 Tunnelbau (" & strJanuar & ")", lstTexte)
+
+        ' Aus dem Reader genommen bietet das Fenster gleich "Fenster in Reader" an.
+        DokumentTests.Werkzeug(frmAnsicht, "mnuAnzeigeAusReader").PerformClick()
+        Assert.Null(frmAnsicht.MdiParent)
+        Assert.Equal({True, False}, {DokumentTests.Werkzeug(frmAnsicht, "mnuAnzeigeInReader").Available, DokumentTests.Werkzeug(frmAnsicht, "mnuAnzeigeAusReader").Available})
     End Sub
 
     <Fact>
