@@ -318,7 +318,7 @@ Public Class SuchenTests
         Dim arrDokumente(,) As String = {{"V1", "S1", "03.01.11", "Brückenbau", "Allgemeine Grundlagen für Planung und Bau von Brücken im Straßennetz. Die Brücke aus Spannbeton wird jährlich geprüft, die Ergebnisse der Prüfung werden im Prüfbuch des Bauwerks festgehalten und ausgewertet."},
                                          {"V2", "S2", "03.01.12", "Tunnelbau", "Der Tunnel im Fels braucht eine Belüftung."}}
         For intDok As Integer = 0 To 1
-            Dim bytDatei() As Byte = Text.Encoding.ASCII.GetBytes("%PDF-1.4 " & arrDokumente(intDok, 0) & vbLf)
+            Dim bytDatei() As Byte = DokumentTests.PDFErzeugen({arrDokumente(intDok, 3)}, {arrDokumente(intDok, 3)}, {0})
             File.WriteAllBytes(Path.Combine(strNeu, arrDokumente(intDok, 0) & ".pdf"), bytDatei)
             Ausfuehren(strDB, "INSERT INTO staProduktgruppenstruktur (IDProduktgruppenStruktur, IDProduktgruppe, NUMMER, IDArt, Titel, Sortierung, nAnzeigen, nAktiv) VALUES (@p1, 'PG1', @p2, 4, @p3, 3, 0, 0)", arrDokumente(intDok, 1), arrDokumente(intDok, 2), arrDokumente(intDok, 3))
             Ausfuehren(strDB, "INSERT INTO staProduktVersionen (IDProduktVersion, IDProduktgruppenStruktur, Titel, Versionsnummer, Ausgabedatum, DateiLink, DateiDatei, DateiExt, md5FGD, nAktiv) VALUES (@p1, @p2, @p3, 1, '2024-01-01 00:00:00', @p4, @p5, 'pdf', @p6, 0)",
