@@ -258,8 +258,8 @@ Module modAbgleich
                                         If objColumn.ColumnName = "ArtikelLink" Or objColumn.ColumnName = "ArtikelDatei" Or objColumn.ColumnName = "ArtikelExt" Then
                                             ' A server value of "" with a non-empty client value
                                             ' does not trigger an update by itself. If another
-                                            ' column triggers one, the copy loop below still
-                                            ' writes the server's "" into the client.
+                                            ' column triggers one, the copy loop below keeps
+                                            ' the client value.
                                             If Not (objRowServer.Item(objColumn.ColumnName) = "" And objRowClient.Item(objColumn.ColumnName) <> "") Then
                                                 bolUpdate = True
                                             End If
@@ -357,6 +357,8 @@ Module modAbgleich
                                         End If
                                     End If
                                 End If
+                                Dim bolBehalten As Boolean = (objColumn.ColumnName = "ArtikelLink" Or objColumn.ColumnName = "ArtikelDatei" Or objColumn.ColumnName = "ArtikelExt") AndAlso objRowServer.Item(objColumn.ColumnName) = "" AndAlso objRowClient.Item(objColumn.ColumnName) <> ""
+                                If bolBehalten Then bolUpdate = False
                                 If bolUpdate = True Then
                                     Select Case objColumn.ColumnName
                                         Case "Ausgabedatum"
@@ -371,10 +373,12 @@ Module modAbgleich
                                             objRowClient.Item("upDownload") = True
                                     End Select
                                 End If
-                                ' Every remaining server column is copied, including empty Link,
-                                ' Datei or Ext values. The keep-if-empty rule above only affects
-                                ' whether the update is triggered.
-                                objRowClient.Item(objColumn.ColumnName) = objRowServer.Item(objColumn.ColumnName)
+                                ' Every remaining server column is copied, except an empty Link,
+                                ' Datei or Ext value where the client still holds one; such a
+                                ' value does not mark the document for download either.
+                                If Not bolBehalten Then
+                                    objRowClient.Item(objColumn.ColumnName) = objRowServer.Item(objColumn.ColumnName)
+                                End If
                             End If
                         End If
                     Next
@@ -527,8 +531,8 @@ Module modAbgleich
                                         'Link, Datei oder Ext --- Falls auf der Serverseite nichts drin steht, soll es clientseits nicht gelöscht werden
                                         If objColumn.ColumnName = "DateiLink" Or objColumn.ColumnName = "DateiDatei" Or objColumn.ColumnName = "DateiExt" Then
                                             ' As in MakeDetailVergleichMitDatei, an empty server
-                                            ' value only suppresses the trigger. It is still
-                                            ' copied if another column triggers the update.
+                                            ' value suppresses the trigger. It is not copied
+                                            ' if another column triggers the update.
                                             If Not (objRowServer.Item(objColumn.ColumnName) = "" And objRowClient.Item(objColumn.ColumnName) <> "") Then
                                                 bolUpdate = True
                                             End If
@@ -618,6 +622,8 @@ Module modAbgleich
                                         End If
                                     End If
                                 End If
+                                Dim bolBehalten As Boolean = (objColumn.ColumnName = "DateiLink" Or objColumn.ColumnName = "DateiDatei" Or objColumn.ColumnName = "DateiExt") AndAlso objRowServer.Item(objColumn.ColumnName) = "" AndAlso objRowClient.Item(objColumn.ColumnName) <> ""
+                                If bolBehalten Then bolUpdate = False
                                 If bolUpdate = True Then
                                     Select Case objColumn.ColumnName
                                         Case "Ausgabedatum"
@@ -636,7 +642,9 @@ Module modAbgleich
                                             objRowClient.Item("upDownload") = True
                                     End Select
                                 End If
-                                objRowClient.Item(objColumn.ColumnName) = objRowServer.Item(objColumn.ColumnName)
+                                If Not bolBehalten Then
+                                    objRowClient.Item(objColumn.ColumnName) = objRowServer.Item(objColumn.ColumnName)
+                                End If
                             End If
                         End If
                     Next
