@@ -61,6 +61,7 @@ Module modDatumDaten
                 objAdapter.UpdateCommand = objCommandBuilder.GetUpdateCommand()
 
                 objAdapter.Update(objTable)
+                SetDBLastUpdateDatum = True
                 objTable.AcceptChanges()
                 objCommandBuilder.Dispose()
                 objAdapter.Dispose()
@@ -134,6 +135,7 @@ Ende:
                 objAdapter.UpdateCommand = objCommandBuilder.GetUpdateCommand()
 
                 objAdapter.Update(objTable)
+                SetDBLastAppUpdateDatum = True
                 objTable.AcceptChanges()
                 objCommandBuilder.Dispose()
                 objAdapter.Dispose()
