@@ -52,8 +52,11 @@ Module modMD5
         ' die Datei zum Lesen öffnen
         Dim fs As New FileStream(sFile, FileMode.Open, FileAccess.Read, FileShare.Read, 8192)
         ' Dateiverschlüsselung
-        md5.ComputeHash(fs)
-        fs.Close()
+        Try
+            md5.ComputeHash(fs)
+        Finally
+            fs.Close()
+        End Try
 
         'Verschlüsselungskennung holen
         Dim hash() As Byte = md5.Hash
