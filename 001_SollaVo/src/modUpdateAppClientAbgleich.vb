@@ -8,6 +8,7 @@ Module modUpdateAppClientAbgleich
     ''' hashes the matching local files.
     ''' </summary>
     Public Function GetUpdateAppClientDaten(ByRef dsClientDaten As System.Data.DataSet) As Boolean
+        Dim strFehler As String = ""
 
         Try
             myConnData = New System.Data.OleDb.OleDbConnection(strConnectionRead)
@@ -23,11 +24,11 @@ Module modUpdateAppClientAbgleich
         ' that same object. A later call replaces both fields.
         dsUpdate = dsClientDaten
 
-        WriteAppLizenzenArtikel()
-        WriteStruktur()
+        strFehler &= WriteAppLizenzenArtikel()
+        strFehler &= WriteStruktur()
 
-        WriteAktuellStrasse()
-        WriteAktuellSchiene()
+        strFehler &= WriteAktuellStrasse()
+        strFehler &= WriteAktuellSchiene()
 
         ' The connection can be closed before hashing because MakeLocalMD5 only reads local files
         ' and the rows already in memory.
@@ -37,6 +38,8 @@ Module modUpdateAppClientAbgleich
         If bolMakeMD5Lokal Then
             Call MakeLocalMD5()
         End If
+
+        GetUpdateAppClientDaten = (strFehler = "")
 
     End Function
 
@@ -60,9 +63,9 @@ Module modUpdateAppClientAbgleich
             myDataAdapter = New System.Data.OleDb.OleDbDataAdapter(myCommand)
             myDataAdapter.Fill(dsUpdate, "staAppLizenzenArtikel")
         Catch ex As Exception
-
+            WriteAppLizenzenArtikel = ex.ToString()
         Finally
-            myDataAdapter.Dispose()
+            If myDataAdapter IsNot Nothing Then myDataAdapter.Dispose()
             myCommand.Dispose()
         End Try
 
@@ -91,9 +94,9 @@ Module modUpdateAppClientAbgleich
             ' stays DBNull in every row.
             dsUpdate.Tables("staAppArtikel").Columns.Add("md5FGDCheck", System.Type.GetType("System.String"))
         Catch ex As Exception
-
+            WriteStruktur &= ex.ToString()
         Finally
-            myDataAdapter.Dispose()
+            If myDataAdapter IsNot Nothing Then myDataAdapter.Dispose()
             myCommand.Dispose()
         End Try
 
@@ -108,9 +111,9 @@ Module modUpdateAppClientAbgleich
             myDataAdapter = New System.Data.OleDb.OleDbDataAdapter(myCommand)
             myDataAdapter.Fill(dsUpdate, "staAppArtikelArtikelgruppen")
         Catch ex As Exception
-
+            WriteStruktur &= ex.ToString()
         Finally
-            myDataAdapter.Dispose()
+            If myDataAdapter IsNot Nothing Then myDataAdapter.Dispose()
             myCommand.Dispose()
         End Try
 
@@ -124,9 +127,9 @@ Module modUpdateAppClientAbgleich
             myDataAdapter.Fill(dsUpdate, "staAppProdukt")
             dsUpdate.Tables("staAppProdukt").Columns.Add("md5FGDCheck", System.Type.GetType("System.String"))
         Catch ex As Exception
-
+            WriteStruktur &= ex.ToString()
         Finally
-            myDataAdapter.Dispose()
+            If myDataAdapter IsNot Nothing Then myDataAdapter.Dispose()
             myCommand.Dispose()
         End Try
 
@@ -140,9 +143,9 @@ Module modUpdateAppClientAbgleich
             myDataAdapter.Fill(dsUpdate, "staAppProduktArtikel")
             dsUpdate.Tables("staAppProduktArtikel").Columns.Add("md5FGDCheck", System.Type.GetType("System.String"))
         Catch ex As Exception
-
+            WriteStruktur &= ex.ToString()
         Finally
-            myDataAdapter.Dispose()
+            If myDataAdapter IsNot Nothing Then myDataAdapter.Dispose()
             myCommand.Dispose()
         End Try
 
@@ -156,9 +159,9 @@ Module modUpdateAppClientAbgleich
             myDataAdapter.Fill(dsUpdate, "staAppProduktVersionen")
             dsUpdate.Tables("staAppProduktVersionen").Columns.Add("md5FGDCheck", System.Type.GetType("System.String"))
         Catch ex As Exception
-
+            WriteStruktur &= ex.ToString()
         Finally
-            myDataAdapter.Dispose()
+            If myDataAdapter IsNot Nothing Then myDataAdapter.Dispose()
             myCommand.Dispose()
         End Try
 
@@ -172,9 +175,9 @@ Module modUpdateAppClientAbgleich
             myDataAdapter.Fill(dsUpdate, "staAppProduktVersionenArtikel")
             dsUpdate.Tables("staAppProduktVersionenArtikel").Columns.Add("md5FGDCheck", System.Type.GetType("System.String"))
         Catch ex As Exception
-
+            WriteStruktur &= ex.ToString()
         Finally
-            myDataAdapter.Dispose()
+            If myDataAdapter IsNot Nothing Then myDataAdapter.Dispose()
             myCommand.Dispose()
         End Try
 
@@ -197,9 +200,9 @@ Module modUpdateAppClientAbgleich
             myDataAdapter.Fill(dsUpdate, "pubRENBEDORAktuellStrasse")
             dsUpdate.Tables("pubRENBEDORAktuellStrasse").Columns.Add("md5FGDCheck", System.Type.GetType("System.String"))
         Catch ex As Exception
-
+            WriteAktuellStrasse = ex.ToString()
         Finally
-            myDataAdapter.Dispose()
+            If myDataAdapter IsNot Nothing Then myDataAdapter.Dispose()
             myCommand.Dispose()
         End Try
 
@@ -223,9 +226,9 @@ Module modUpdateAppClientAbgleich
             myDataAdapter.Fill(dsUpdate, "pubRENBEDORAktuellSchiene")
             dsUpdate.Tables("pubRENBEDORAktuellSchiene").Columns.Add("md5FGDCheck", System.Type.GetType("System.String"))
         Catch ex As Exception
-
+            WriteAktuellSchiene = ex.ToString()
         Finally
-            myDataAdapter.Dispose()
+            If myDataAdapter IsNot Nothing Then myDataAdapter.Dispose()
             myCommand.Dispose()
         End Try
 
