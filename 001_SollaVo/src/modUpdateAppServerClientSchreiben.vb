@@ -120,10 +120,12 @@ Module modUpdateAppServerClientSchreiben
             myConnIndex.Close()
             myConnSeitenIndex.Close()
 
+            WriteUpdateAppServerClient = True
+
         Catch ex As Exception
-            ' Only a fixed text is logged here, and the exception message is not kept. Where the
-            ' exception came from cannot be told from the log.
-            Call subMeldung("Fehler Datenschreiben")
+            ' A fixed text is logged here together with the exception message, and the function
+            ' then returns False.
+            Call subMeldung("Fehler Datenschreiben: " & ex.Message)
         End Try
 
         ' This is reached after success and after a caught error. On the success path the
@@ -203,8 +205,8 @@ Module modUpdateAppServerClientSchreiben
         ' content is requested in a second call.
         Dim MyData As UpdateWebFileDaten = aktRENBEDORService.UpdateGetFileDaten(strDatatableName, strIDFilename, strLokalName, strLokalOrt, strLokalMachineID, strLokalLizenzkey, strLokalRegistrierkey, strLokalFreischaltkey)
 
-        ' When the service reports bolInOrdnung False, nothing is downloaded or written, and both
-        ' result fields stay empty.
+        ' When the service reports bolInOrdnung False, nothing is downloaded or written, strMeldung
+        ' is set and strIDIndex stays empty.
         If MyData.bolInOrdnung = True Then
             Call subMeldung("Download von " & GetFileSizeKB(MyData.dblFileSize) & " für der Datei " & MyData.strName)
 
@@ -222,9 +224,10 @@ Module modUpdateAppServerClientSchreiben
                 ' The content goes to a .tmp file first, so the existing target is replaced only
                 ' after the size check below. FileMode.Create overwrites a .tmp left over from an
                 ' earlier run.
-                Dim fsNeuer As FileStream = New FileStream(strFilenameNew & ".tmp", System.IO.FileMode.Create)
-                fsNeuer.Write(myFile.bytFile, 0, myFile.bytFile.Length)
-                fsNeuer.Close()
+                Using fsNeuer As FileStream = New FileStream(strFilenameNew & ".tmp", System.IO.FileMode.Create)
+                    fsNeuer.Write(myFile.bytFile, 0, myFile.bytFile.Length)
+                    fsNeuer.Close()
+                End Using
 
                 Dim fiUpdate As New System.IO.FileInfo(strFilenameNew & ".tmp")
                 ' The byte count on disk must equal the size the service announced. Any
@@ -232,10 +235,10 @@ Module modUpdateAppServerClientSchreiben
                 ' target file as it was.
                 If fiUpdate.Length = myFile.dblFileSize Then
 
-                    Dim readStream As IO.Stream = IO.File.Open(strFilenameNew & ".tmp", IO.FileMode.Open, IO.FileAccess.Read)
+                    Using readStream As IO.Stream = IO.File.Open(strFilenameNew & ".tmp", IO.FileMode.Open, IO.FileAccess.Read)
                     ' FileMode.Create truncates an existing target, so from this point on the old
                     ' content of the target is gone.
-                    Dim writeStream As IO.Stream = IO.File.Open(strFilenameNew, IO.FileMode.Create, IO.FileAccess.Write)
+                    Using writeStream As IO.Stream = IO.File.Open(strFilenameNew, IO.FileMode.Create, IO.FileAccess.Write)
 
                     ' Flushen Sie nicht benötigte Byte und schreiben Sie dann die Datei, 
                     ' um eine schnellstmögliche Freigabe der Daten im RAM zu erreichen
@@ -260,6 +263,8 @@ Module modUpdateAppServerClientSchreiben
                     ' Dispose
                     readStream.Dispose()
                     writeStream.Dispose()
+                    End Using
+                    End Using
 
                     ' This clears attributes such as read-only on the newly written target.
                     System.IO.File.SetAttributes(strFilenameNew, FileAttribute.Normal)
@@ -289,6 +294,9 @@ Module modUpdateAppServerClientSchreiben
 
             End If
 
+        Else
+            Call subMeldung("Datei für " & strTitel & " nicht in Ordnung")
+            WriteFile.strMeldung = "Datei nicht in Ordnung"
         End If
 
     End Function
@@ -556,6 +564,7 @@ Module modUpdateAppServerClientSchreiben
                         myDataAdapter = New OleDb.OleDbDataAdapter(myCommand)
                         myDataAdapter.Fill(dtaAktuell)
                     Catch ex As Exception
+                        Call subMeldung(ex.Message)
                     Finally
                         myDataAdapter.Dispose()
                         myCommand.Dispose()
@@ -748,6 +757,7 @@ Module modUpdateAppServerClientSchreiben
                         myDataAdapter = New OleDb.OleDbDataAdapter(myCommand)
                         myDataAdapter.Fill(dtaAktuell)
                     Catch ex As Exception
+                        Call subMeldung(ex.Message)
                     Finally
                         myDataAdapter.Dispose()
                         myCommand.Dispose()
@@ -904,6 +914,7 @@ Module modUpdateAppServerClientSchreiben
                     myDataAdapter = New OleDb.OleDbDataAdapter(myCommand)
                     myDataAdapter.Fill(dtaAktuell)
                 Catch ex As Exception
+                    Call subMeldung(ex.Message)
                 Finally
                     myDataAdapter.Dispose()
                     myCommand.Dispose()
@@ -1053,6 +1064,7 @@ Module modUpdateAppServerClientSchreiben
                         myDataAdapter = New OleDb.OleDbDataAdapter(myCommand)
                         myDataAdapter.Fill(dtaAktuell)
                     Catch ex As Exception
+                        Call subMeldung(ex.Message)
                     Finally
                         myDataAdapter.Dispose()
                         myCommand.Dispose()
@@ -1223,6 +1235,7 @@ Module modUpdateAppServerClientSchreiben
                         myDataAdapter = New OleDb.OleDbDataAdapter(myCommand)
                         myDataAdapter.Fill(dtaAktuell)
                     Catch ex As Exception
+                        Call subMeldung(ex.Message)
                     Finally
                         myDataAdapter.Dispose()
                         myCommand.Dispose()
@@ -1394,6 +1407,7 @@ Module modUpdateAppServerClientSchreiben
                         myDataAdapter = New OleDb.OleDbDataAdapter(myCommand)
                         myDataAdapter.Fill(dtaAktuell)
                     Catch ex As Exception
+                        Call subMeldung(ex.Message)
                     Finally
                         myDataAdapter.Dispose()
                         myCommand.Dispose()
@@ -1563,6 +1577,7 @@ Module modUpdateAppServerClientSchreiben
                         myDataAdapter = New OleDb.OleDbDataAdapter(myCommand)
                         myDataAdapter.Fill(dtaAktuell)
                     Catch ex As Exception
+                        Call subMeldung(ex.Message)
                     Finally
                         myDataAdapter.Dispose()
                         myCommand.Dispose()
@@ -1757,6 +1772,7 @@ Module modUpdateAppServerClientSchreiben
                         myDataAdapter = New OleDb.OleDbDataAdapter(myCommand)
                         myDataAdapter.Fill(dtaAktuell)
                     Catch ex As Exception
+                        Call subMeldung(ex.Message)
                     Finally
                         myDataAdapter.Dispose()
                         myCommand.Dispose()
@@ -1930,6 +1946,7 @@ Module modUpdateAppServerClientSchreiben
                         myDataAdapter = New OleDb.OleDbDataAdapter(myCommand)
                         myDataAdapter.Fill(dtaAktuell)
                     Catch ex As Exception
+                        Call subMeldung(ex.Message)
                     Finally
                         myDataAdapter.Dispose()
                         myCommand.Dispose()
