@@ -12,6 +12,7 @@ Module modUpdateGetClientDaten
 
     Dim myConnData As OleDb.OleDbConnection
     Dim dsUpdate As System.Data.DataSet
+    Dim bolMD5Fehler As Boolean
 
     ''' <summary>
     ''' Adds the update tables to the caller's dataset object itself (dsUpdate points to it),
@@ -62,7 +63,9 @@ Module modUpdateGetClientDaten
         ' md5 der lokalen Dateien berechnen
         ' und ins Dataset DT schreiben (md5FGDCheck)
 
+        bolMD5Fehler = False
         Call MakeLocalMD5()
+        GetUpdateClientDaten = Not bolMD5Fehler
 
     End Function
 
@@ -506,7 +509,7 @@ Module modUpdateGetClientDaten
                 ' Only articles with extension pdf or fgp are hashed. Other rows keep
                 ' md5FGDCheck as DBNull, unlike the empty string written for a missing file,
                 ' so a consumer sees two different "no hash" values.
-                If indexSA("ArtikelExt") = "pdf" Or indexSA("ArtikelExt") = "fgp" Then
+                If indexSA("ArtikelExt").ToString() = "pdf" Or indexSA("ArtikelExt").ToString() = "fgp" Then
 
                     indexSA.BeginEdit()
 
@@ -544,7 +547,7 @@ Module modUpdateGetClientDaten
                     strFGDDatei = indexSA("ArtikelDatei")
                 End If
 
-                If indexSA("ArtikelExt") = "pdf" Or indexSA("ArtikelExt") = "fgp" Then
+                If indexSA("ArtikelExt").ToString() = "pdf" Or indexSA("ArtikelExt").ToString() = "fgp" Then
 
                     indexSA.BeginEdit()
 
@@ -640,6 +643,7 @@ Module modUpdateGetClientDaten
 
 
         Catch ex As Exception
+            bolMD5Fehler = True
 
 
         End Try
