@@ -85,6 +85,7 @@ Module modUpdateProduktgruppenSchreiben
 			' Update durchf黵en und beenden
 			cdCommandUp.Update(dtProduktgruppe)
 			dtProduktgruppe.AcceptChanges()
+			bolReturn = True
 			
 			cdCommandAktUp.Dispose()
 			cdCommandUp.Dispose()
@@ -92,8 +93,8 @@ Module modUpdateProduktgruppenSchreiben
 			Exit Function
 		Finally
 			' Update beenden
-			cdCommandAktUp.Dispose()
-			cdCommandUp.Dispose()
+			If Not cdCommandAktUp Is Nothing Then cdCommandAktUp.Dispose()
+			If Not cdCommandUp Is Nothing Then cdCommandUp.Dispose()
 			' Verbindung schliessen und freigeben
 			cnConnection.Close()
 			cnConnection.Dispose()
