@@ -96,6 +96,7 @@ Module modUpdateServerClientSchreiben
             myConnData.Close()
             myConnIndex.Close()
             myConnSeitenIndex.Close()
+            WriteUpdateServerClient = True
 
         Catch ex As Exception
             ' An exception in one step skips all later steps. Steps already finished stay written,
@@ -173,6 +174,7 @@ Module modUpdateServerClientSchreiben
             If Dateidaten.bolInOrdnung Then
                 subMeldung("Download von " & GetFileSizeKB(Dateidaten.dblFileSize) & " für die Datei " & Dateidaten.strName)
             Else
+                WriteFile.strMeldung = "Fehlerhafte Übertragung"
                 Exit Function
             End If
             Dim Datei As UpdateWebFileDetail
@@ -194,17 +196,19 @@ Module modUpdateServerClientSchreiben
             ' inside the folder that was already checked.
             myFileTMP = strFilenameNew & ".tmp"
             objIN = New FileStream(myFileTMP, FileMode.Create)
-            objIN.Write(Datei.bytFile, 0, Datei.bytFile.Length)
-            objIN.Close()
+            Using objIN
+                objIN.Write(Datei.bytFile, 0, Datei.bytFile.Length)
+                objIN.Close()
+            End Using
 
             Dim info As New FileInfo(myFileTMP)
             ' The size of the written file is compared with dblFileSize from the service. If they
             ' differ, the existing target stays untouched.
             If info.Length = Datei.dblFileSize Then
-                Dim inp As Stream = File.Open(myFileTMP, FileMode.Open, FileAccess.Read)
+                Using inp As Stream = File.Open(myFileTMP, FileMode.Open, FileAccess.Read)
                 ' FileMode.Create truncates an existing target, so the old version is replaced in
                 ' full.
-                Dim outp As Stream = File.Open(strFilenameNew, FileMode.Create, FileAccess.Write)
+                Using outp As Stream = File.Open(strFilenameNew, FileMode.Create, FileAccess.Write)
                 Dim buffer(1023) As Byte
                 Dim bytcount As Integer = buffer.Length
                 ' The loop copies in blocks of up to 1024 bytes and ends when Read returns 0 at
@@ -218,6 +222,8 @@ Module modUpdateServerClientSchreiben
                 outp.Close()
                 inp.Dispose()
                 outp.Dispose()
+                End Using
+                End Using
                 ' The stored file gets the attribute value 0, so flags from an earlier copy are
                 ' not kept.
                 File.SetAttributes(strFilenameNew, CType(0, IO.FileAttributes))
@@ -254,7 +260,11 @@ Module modUpdateServerClientSchreiben
         Dim myIndex As UpdateWebFileIndexDetail
         ' The index is fetched before anything is deleted. A service error therefore leaves the
         ' existing index rows in place.
-        myIndex = aktRENBEDORService.UpdateGetFileIndex(strIDArtikel)
+        Try
+            myIndex = aktRENBEDORService.UpdateGetFileIndex(strIDArtikel)
+        Catch ex As Exception
+            Return ex.Message
+        End Try
         If Not myIndex.strMeldung = "" Then
             subMeldung(myIndex.strMeldung)
             WriteIndex = myIndex.strMeldung
@@ -415,6 +425,7 @@ Module modUpdateServerClientSchreiben
                     myAdapter.Fill(myDtProduktgruppe)
 
                 Catch ex As Exception
+                    Throw
 
                 Finally
                     myAdapter.Dispose()
@@ -464,6 +475,7 @@ Module modUpdateServerClientSchreiben
                     myAdapter.Fill(myDtProduktgruppe)
 
                 Catch ex As Exception
+                    Call subMeldung(ex.Message)
 
                 Finally
                     myAdapter.Dispose()
@@ -646,6 +658,7 @@ Module modUpdateServerClientSchreiben
                         myAdapter.Fill(myDtCDProduktion)
 
                     Catch ex As Exception
+                        Call subMeldung(ex.Message)
 
                     Finally
                         myAdapter.Dispose()
@@ -811,6 +824,7 @@ Module modUpdateServerClientSchreiben
                     myAdapter.Fill(myDtStruktur)
 
                 Catch ex As Exception
+                    Call subMeldung(ex.Message)
 
                 Finally
                     myAdapter.Dispose()
@@ -938,6 +952,7 @@ Module modUpdateServerClientSchreiben
                     myAdapter.Fill(myDtStruktur)
 
                 Catch ex As Exception
+                    Call subMeldung(ex.Message)
 
                 Finally
                     myAdapter.Dispose()
@@ -1091,6 +1106,7 @@ Module modUpdateServerClientSchreiben
                         myAdapter.Fill(myDtProduktVersionen)
 
                     Catch ex As Exception
+                        Call subMeldung(ex.Message)
 
                     Finally
                         myAdapter.Dispose()
@@ -1260,6 +1276,7 @@ Module modUpdateServerClientSchreiben
                         myAdapter.Fill(myDtProduktVersionenArtikel)
 
                     Catch ex As Exception
+                        Call subMeldung(ex.Message)
 
                     Finally
                         myAdapter.Dispose()
@@ -1419,6 +1436,7 @@ Module modUpdateServerClientSchreiben
                     myAdapter.Fill(myDtArtikelgruppe)
 
                 Catch ex As Exception
+                    Call subMeldung(ex.Message)
 
                 Finally
                     myAdapter.Dispose()
@@ -1567,6 +1585,7 @@ Module modUpdateServerClientSchreiben
                         myAdapter.Fill(myDtArtikelgruppeArtikel)
 
                     Catch ex As Exception
+                        Call subMeldung(ex.Message)
 
                     Finally
                         myAdapter.Dispose()
@@ -1743,6 +1762,7 @@ Module modUpdateServerClientSchreiben
                         myAdapter.Fill(myDtArtikelgruppeArtikel)
 
                     Catch ex As Exception
+                        Call subMeldung(ex.Message)
 
                     Finally
                         myAdapter.Dispose()
@@ -1917,6 +1937,7 @@ Module modUpdateServerClientSchreiben
                         myAdapter.Fill(myDtArtikelgruppeArtikel)
 
                     Catch ex As Exception
+                        Call subMeldung(ex.Message)
 
                     Finally
                         myAdapter.Dispose()
