@@ -60,6 +60,7 @@ Module modUpdateWebStart
             objRENBEDORService = New RENBEDORService()
         Catch ex As Exception
             strMeldung = Now() & " " & "Die Verbindung mit dem RENBEDOR-Service konnte nicht hergestellt werden." & vbNewLine
+            objOleDbConnection.Dispose()
             Exit Function
         End Try
 
@@ -135,6 +136,7 @@ Module modUpdateWebStart
                         If objUpdateWebDetail.strMeldung <> "" Then
                             strMeldung = Now() & " " & objUpdateWebDetail.strMeldung & vbNewLine
                             objRENBEDORService.Dispose()
+                            objOleDbConnection.Dispose()
                             Exit Function
                         Else
                             Call WriteProduktgruppenUpdate(objUpdateWebDetail.dsServerDaten) 'Einfügen in die lokale Datenbank
@@ -150,6 +152,7 @@ Module modUpdateWebStart
         Catch ex As Exception
             strMeldung = Now() & " " & ex.Message & vbNewLine
             objRENBEDORService.Dispose()
+            objOleDbConnection.Dispose()
             Exit Function
         End Try
 
@@ -230,6 +233,7 @@ Module modUpdateWebStart
 
         Catch ex As Exception
             strMeldung = Now() & " " & ex.Message & vbNewLine
+            objOleDbConnection.Dispose()
             Exit Function
         Finally
             If Not (objOleDbDataAdapter Is Nothing) Then
@@ -526,7 +530,7 @@ Module modUpdateWebStart
                     strMeldung = Now() & " " & "Updatevorgang beendet" & vbNewLine & strMeldung
                     objRENBEDORService.UpdateEnde(strGUID, strClientInfoEncrypt("LEER"), strClientInfoEncrypt(strMeldung))
                     objRENBEDORService.Dispose()
-                    objAktivierung.bolNeueDaten = True
+                    objAktivierung.bolNeueDaten = False
                     Return objAktivierung
                 End If
             End If
@@ -658,7 +662,7 @@ Module modUpdateWebStart
             Else
                 strMeldung = Now() & " " & "Es wurden keine Updates gefunden" & vbNewLine & strMeldung
                 objRENBEDORService.UpdateEnde(strGUID, strClientInfoEncrypt("LEER"), strClientInfoEncrypt(strMeldung))
-                objAktivierung.bolNeueDaten = True
+                objAktivierung.bolNeueDaten = False
             End If
 
             ' This Dispose is reached only on the normal path, not after an exception.
