@@ -93,8 +93,8 @@ Public Class frmAequivalenz
         MessageBox.Show(e.InvalidText & " ist kein gültiger Eintrag", "Ungültiger Eintrag")
         If Not e.LastValidValue Is Nothing Then
             cmbNeu.Value = e.LastValidValue
-        Else
-            ' With no earlier valid value, the selection falls back to the first row.
+        ElseIf cmbNeu.Rows.Count > 0 Then
+            ' With no earlier valid value, the selection falls back to the first row, if any.
             cmbNeu.SelectedRow = cmbNeu.Rows(0)
         End If
     End Sub
@@ -104,7 +104,7 @@ Public Class frmAequivalenz
         MessageBox.Show(e.InvalidText & " ist kein gültiger Eintrag", "Ungültiger Eintrag")
         If Not e.LastValidValue Is Nothing Then
             cmbAlt.Value = e.LastValidValue
-        Else
+        ElseIf cmbAlt.Rows.Count > 0 Then
             cmbAlt.SelectedRow = cmbAlt.Rows(0)
         End If
     End Sub
