@@ -655,6 +655,7 @@ Public Class frmDBEingabeGR
         objfrmProxy.StartPosition = FormStartPosition.CenterParent
 
         Call objfrmProxy.ShowDialog(Me)
+        objfrmProxy.Dispose()
     End Sub
 
 
