@@ -67,7 +67,8 @@ Public Class frmDBLokalEingabe
             Befehl = New OleDbCommand(sql, Verbindung)
             da = New OleDbDataAdapter(Befehl)
             ' Fill adds to the rows dtLizenz already holds. The table is created once per Load,
-            ' not per call.
+            ' not per call, so it is emptied first.
+            dtLizenz.Clear()
             da.Fill(dtLizenz)
             dtLizenz.DefaultView.Sort = "FreischaltungAm ASC"
             dgLizenzen.DataSource = dtLizenz.DefaultView
@@ -290,6 +291,8 @@ Public Class frmDBLokalEingabe
             'Änderungen vorgenommen
             If MsgBox("Sie haben Änderungen an dem Datensatz vorgenommen, wollen Sie diese speichern?", MsgBoxStyle.Question + MsgBoxStyle.YesNo) <> MsgBoxResult.Yes Then
                 Me.Close()
+            Else
+                butSchreiben_Click(sender, e)
             End If
         Else
             Me.Close()
