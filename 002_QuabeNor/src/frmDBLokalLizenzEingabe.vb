@@ -257,7 +257,7 @@ Public Class frmDBLokalLizenzEingabe
                                        "Falls Sie einen Proxy-Server verwenden, überprüfen Sie bitte die Daten unter Menü/Daten/Proxy Einstellungen.", _
                                        MsgBoxStyle.Critical)
                                 Cursor.Current = Cursors.Default
-                                RENBEDORServer.Dispose()
+                                If RENBEDORServer IsNot Nothing Then RENBEDORServer.Dispose()
                                 Exit Sub
                             End Try
 
@@ -330,7 +330,7 @@ Public Class frmDBLokalLizenzEingabe
                            "Falls Sie einen Proxy-Server verwenden, überprüfen Sie bitte die Daten unter Menü/Daten/Proxy Einstellungen.", _
                            MsgBoxStyle.Critical)
                     Cursor.Current = Cursors.Default
-                    RENBEDORServer.Dispose()
+                    If RENBEDORServer IsNot Nothing Then RENBEDORServer.Dispose()
                     Exit Sub
                 End Try
 
