@@ -430,6 +430,7 @@ Partial Public Class frmHaupt
 			.ControlBox = True
 			.StartPosition = FormStartPosition.CenterParent
 			.ShowDialog(Me)
+			.Dispose()
 		End With
 
 	End Function
