@@ -539,7 +539,7 @@ Partial Public Class frmHaupt
                 frmLokalWebUpdate.MinimizeBox = False
                 frmLokalWebUpdate.ShowInTaskbar = False
                 frmLokalWebUpdate.ControlBox = False
-                frmDBEingabe.StartPosition = FormStartPosition.CenterParent
+                frmLokalWebUpdate.StartPosition = FormStartPosition.CenterParent
                 ' allerdings wird der bolAutoupdate ausgewertet um zu prüfen ob die Automatischen Updates geprüft wurden
 
                 frmLokalWebUpdate.ShowDialog()
