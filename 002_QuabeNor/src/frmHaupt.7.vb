@@ -158,7 +158,7 @@ Partial Public Class frmHaupt
                             .ShowInTaskbar = False
                             .ControlBox = False
 
-                            frmDBEingabeTMP.StartPosition = FormStartPosition.CenterParent
+                            .StartPosition = FormStartPosition.CenterParent
                             .ShowDialog()
                         End With
                         bolAendern = True
