@@ -22,6 +22,7 @@ Partial Class frmImportPreset
     'Das Bearbeiten mit dem Code-Editor ist nicht möglich.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container
         Dim appearance1 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance
         Me.DockableWindow = New Infragistics.Win.UltraWinDock.DockableWindow
         Me.UltraExplorerBar1 = New Infragistics.Win.UltraWinExplorerBar.UltraExplorerBar
