@@ -26,7 +26,7 @@ Partial Public Class frmPDF
         Dim lngWert As Long
         If e.KeyChar = Microsoft.VisualBasic.ChrW(13) Then
 
-            If IsNumeric(txtSeitenanzahl.Text) Then
+            If IsNumeric(txtSeitenanzahl.Text) AndAlso Abs(CDbl(txtSeitenanzahl.Text)) < Long.MaxValue Then
                 lngWert = txtSeitenanzahl.Text
                 ' Without an offset the viewer's zero-based index is the typed number minus one.
                 ' Out-of-range input leaves the page unchanged and restores "n von Count".
@@ -268,7 +268,7 @@ Partial Public Class frmPDF
         Dim dtbSuchIndexSeiten As DataTable
 
         If Asc(e.KeyChar) = 13 Then
-            If Not (txtSuchen.Value = Nothing And IsDBNull(txtSuchen.Value)) Then
+            If Not (IsNothing(txtSuchen.Value) OrElse IsDBNull(txtSuchen.Value)) Then
                 If txtSuchen.Text <> "" Then
                     strAktSuchenText = txtSuchen.Text
                     ' Mirror the text before TreefillSearch, because setting the other box can
@@ -292,12 +292,17 @@ Partial Public Class frmPDF
             End If
         End If
         ' This runs for every key, not just Enter. KeyPress comes before the character reaches
-        ' Text, so this copies the text as it was before this key. The True/False pair keeps the
-        ' copy from clearing the result list.
-        bolAufbau = True
-        txtSearch.Text = txtSuchen.Text
-        bolAufbau = False
+        ' Text, so the copy is queued to run after this key has been applied (at once while the
+        ' window has no handle yet). The True/False pair in SuchenSpiegeln keeps the copy from
+        ' clearing the result list.
+        If IsHandleCreated Then BeginInvoke(New Action(Of Control, Control)(AddressOf SuchenSpiegeln), txtSuchen, txtSearch) Else SuchenSpiegeln(txtSuchen, txtSearch)
 
+    End Sub
+
+    Private Sub SuchenSpiegeln(ByVal ctlQuelle As Control, ByVal ctlZiel As Control)
+        bolAufbau = True
+        ctlZiel.Text = ctlQuelle.Text
+        bolAufbau = False
     End Sub
 
     Private Sub txtSuchen_EditorButtonClick(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinEditors.EditorButtonEventArgs) Handles txtSuchen.EditorButtonClick
@@ -325,7 +330,7 @@ Partial Public Class frmPDF
 
             Case "SearchSearch"
                 'Suchen wurde geklickt
-                If Not (txtSuchen.Value = Nothing And IsDBNull(txtSuchen.Value)) Then
+                If Not (IsNothing(txtSuchen.Value) OrElse IsDBNull(txtSuchen.Value)) Then
                     If txtSuchen.Text <> "" Then
                         strAktSuchenText = txtSuchen.Text
                         txtSearch.Text = strAktSuchenText
@@ -345,7 +350,7 @@ Partial Public Class frmPDF
     Private Sub txtSearch_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtSearch.KeyPress
         Dim dtbSuchIndexSeiten As DataTable
         If Asc(e.KeyChar) = 13 Then
-            If Not (txtSearch.Value = Nothing And IsDBNull(txtSearch.Value)) Then
+            If Not (IsNothing(txtSearch.Value) OrElse IsDBNull(txtSearch.Value)) Then
                 If txtSearch.Text <> "" Then
                     strAktSuchenText = txtSearch.Text
                     txtSuchen.Text = strAktSuchenText
@@ -365,9 +370,7 @@ Partial Public Class frmPDF
             End If
         End If
 
-        bolAufbau = True
-        txtSuchen.Text = txtSearch.Text
-        bolAufbau = False
+        If IsHandleCreated Then BeginInvoke(New Action(Of Control, Control)(AddressOf SuchenSpiegeln), txtSearch, txtSuchen) Else SuchenSpiegeln(txtSearch, txtSuchen)
     End Sub
 
     ''' <summary>
@@ -410,7 +413,7 @@ Partial Public Class frmPDF
 
             Case "SearchSearch"
                 'Suchen wurde geklickt
-                If Not (txtSearch.Value = Nothing And IsDBNull(txtSearch.Value)) Then
+                If Not (IsNothing(txtSearch.Value) OrElse IsDBNull(txtSearch.Value)) Then
                     If txtSearch.Text <> "" Then
                         strAktSuchenText = txtSearch.Text
                         txtSuchen.Text = strAktSuchenText
