@@ -153,7 +153,7 @@ Partial Public Class frmPDF
         Dim aktDataRow As DataRow
         Dim nodeTVNode As Infragistics.Win.UltraWinTree.UltraTreeNode
         '
-        strNameSuchen = Regex.Replace(strNameSuchen, "([%_\[])", "[$1]")
+        strNameSuchen = Regex.Replace(strNameSuchen, "([%_\[\]*])", "[$1]")
         ' Single quotes are doubled because the term sits inside a quoted filter literal, e.g.
         ' "O'Neil" becomes "O''Neil".
         strNameSuchen = Replace(strNameSuchen, "'", "''")
