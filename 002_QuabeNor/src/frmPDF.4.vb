@@ -248,9 +248,9 @@ Partial Public Class frmPDF
             ' characters long or Substring throws.
             strDateiOhneExt = strDatei.Substring(0, strDatei.Length - 4)
             strDBPfadOhneExt = strDBPfad.Substring(0, strDBPfad.Length - 4)
-            ' The dialog's extension comes from the stored path's last extension with the dot
-            ' removed, so ".pdf" becomes "pdf".
-            strDateiEndung = Path.GetExtension(strSYSDBPfad & strDBPfad)
+            ' The dialog's extension comes from the trimmed stored path's last extension with the
+            ' dot removed, so ".pdf" becomes "pdf".
+            strDateiEndung = Path.GetExtension(strSYSDBPfad & strDBPfadOhneExt)
             strDateiEndung = strDateiEndung.Replace(".", "")
 
         Else
