@@ -141,6 +141,8 @@ Partial Public Class frmPDFWB
 
                     Catch ex As Exception
 
+                        MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK)
+
                     End Try
 
                     ' oDoc is disposed whether or not the save succeeded, because the Try above
@@ -188,10 +190,12 @@ Partial Public Class frmPDFWB
                     oMemory.Close()
                     oMemory = Nothing
 
+                    Dim oDocTMP As O2S.Components.PDF4NET.PDFDocument = Nothing
+
                     Try
 
                         'Neues Dokument anlegen
-                        Dim oDocTMP As New O2S.Components.PDF4NET.PDFDocument
+                        oDocTMP = New O2S.Components.PDF4NET.PDFDocument
                         oDocTMP.SerialNumber = "<PDF4NET-SERIAL-NUMBER>"
                         oDocTMP.PDFVersion = O2S.Components.PDF4NET.PDFVersion.Version17
                         ' This copy is PDF 1.7 with a 128-bit key. Full-quality printing and
@@ -218,6 +222,10 @@ Partial Public Class frmPDFWB
                         oDocTMP = Nothing
 
                     Catch ex As Exception
+
+                        MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK)
+                        If oDocTMP IsNot Nothing Then oDocTMP.Dispose()
+                        oDocTMP = Nothing
 
                     End Try
 
@@ -304,6 +312,9 @@ Partial Public Class frmPDFWB
                         ' Any exception from Print is reported to the user as a print job already
                         ' in progress.
                         MsgBox("Es wird bereits gedruckt!" & vbNewLine & vbNewLine & "Bitte warten Sie den vorhergehenden Druckauftrag ab.", MsgBoxStyle.Information)
+                        aktfrmHaupt.Enabled = True
+                        aktfrmHaupt.ResumeLayout()
+                        bolAktPDFGetPrint = False
                         bolAktDruck = False
                         aktDDialog.Dispose()
                         Exit Sub
