@@ -154,7 +154,7 @@ Partial Public Class frmPDFWB
             End If
             Me.Focus()
             txtSuchen.Focus()
-            aktfrmHaupt.MakeRibbonTabSelect(Me)
+            If Not IsNothing(aktfrmHaupt) Then aktfrmHaupt.MakeRibbonTabSelect(Me)
         End If
         GC.Collect()
     End Sub
@@ -203,10 +203,11 @@ Partial Public Class frmPDFWB
                 Try
                     ' Wraps %, _ and [ in brackets so they count as literal characters in the
                     ' DataTable Like pattern. For example, "50%_A" becomes "50[%][_]A".
-                    strPDFLesezeichen = Regex.Replace(strPDFLesezeichen, "([%_\[])", "[$1]")
+                    Dim strLikeMuster As String = Regex.Replace(strPDFLesezeichen, "([%_\[*])", "[$1]")
                     ' Single quotes are doubled because the title is embedded in a quoted filter
                     ' literal.
                     strPDFLesezeichen = Replace(strPDFLesezeichen, "'", "''")
+                    strLikeMuster = Replace(strLikeMuster, "'", "''")
                     ' An exact match comes first, then a prefix match. If several rows match, the
                     ' first one wins. With no match, the PDF title is kept.
                     Dim drgefundene() As DataRow = dsWoerterbuch.Tables("staWoerterbuchProduktionInhalt").Select("BegriffBook='" & strPDFLesezeichen & "'", "")
@@ -214,7 +215,7 @@ Partial Public Class frmPDFWB
                         Dim aktRow As DataRow = drgefundene(0)
                         aktBookmark.Title = aktRow.Item("BegriffMitKurz")
                     Else
-                        drgefundene = dsWoerterbuch.Tables("staWoerterbuchProduktionInhalt").Select("BegriffBook Like '" & strPDFLesezeichen & "%'", "")
+                        drgefundene = dsWoerterbuch.Tables("staWoerterbuchProduktionInhalt").Select("BegriffBook Like '" & strLikeMuster & "%'", "")
                         If drgefundene.Length > 0 Then
                             Dim aktRow As DataRow = drgefundene(0)
                             aktBookmark.Title = aktRow.Item("BegriffMitKurz")
@@ -235,14 +236,15 @@ Partial Public Class frmPDFWB
     Private Sub MakeLesezeichenNode(ByRef aktBookmark As O2S.Components.PDFView4NET.PDFBookmark)
         For Each aktUnterLesezeichen In aktBookmark.Bookmarks
             Dim strPDFLesezeichen As String = aktUnterLesezeichen.Title
-            strPDFLesezeichen = Regex.Replace(strPDFLesezeichen, "([%_\[])", "[$1]")
+            Dim strLikeMuster As String = Regex.Replace(strPDFLesezeichen, "([%_\[*])", "[$1]")
             strPDFLesezeichen = Replace(strPDFLesezeichen, "'", "''")
+            strLikeMuster = Replace(strLikeMuster, "'", "''")
             Dim drgefundene() As DataRow = dsWoerterbuch.Tables("staWoerterbuchProduktionInhalt").Select("BegriffBook='" & strPDFLesezeichen & "'", "")
             If drgefundene.Length > 0 Then
                 Dim aktRow As DataRow = drgefundene(0)
                 aktUnterLesezeichen.Title = aktRow.Item("BegriffMitKurz")
             Else
-                drgefundene = dsWoerterbuch.Tables("staWoerterbuchProduktionInhalt").Select("BegriffBook Like '" & strPDFLesezeichen & "%'", "")
+                drgefundene = dsWoerterbuch.Tables("staWoerterbuchProduktionInhalt").Select("BegriffBook Like '" & strLikeMuster & "%'", "")
                 If drgefundene.Length > 0 Then
                     Dim aktRow As DataRow = drgefundene(0)
                     aktUnterLesezeichen.Title = aktRow.Item("BegriffMitKurz")
