@@ -190,7 +190,7 @@ Partial Public Class frmPDFWB
         If Asc(e.KeyChar) = 13 Then
             ' Both the tree search and the viewer highlight use the same text, so the tree and the
             ' page marks always show one term.
-            If Not (txtSuchen.Value = Nothing And IsDBNull(txtSuchen.Value)) Then
+            If Not (IsNothing(txtSuchen.Value) OrElse IsDBNull(txtSuchen.Value)) Then
                 If txtSuchen.Text <> "" Then
                     dtSuchIndexSeite = New DataTable
                     DoSearchIndexSeiten(dtSuchIndexSeite, txtSuchen.Text, strIDArtikel)
@@ -228,7 +228,7 @@ Partial Public Class frmPDFWB
                 Windows.Forms.Cursor.Current = Cursors.Default
             Case "SearchSearch"
 
-                If Not (txtSuchen.Value = Nothing And IsDBNull(txtSuchen.Value)) Then
+                If Not (IsNothing(txtSuchen.Value) OrElse IsDBNull(txtSuchen.Value)) Then
                     If txtSuchen.Text <> "" Then
 
                         dtSuchIndexSeite = New DataTable
