@@ -180,7 +180,7 @@ Partial Public Class frmPDFWB
         Dim newrow As DataRow
         Dim x As DataColumn
         Dim strColName As String
-        Dim strSuchbegriffSql As String = Replace(strSuchbegriff, "'", "''")
+        Dim strSuchbegriffSql As String = Replace(Regex.Replace(strSuchbegriff, "[%\[\]]|(?<=.)\*(?=.)", "[$0]"), "'", "''")
 
         dsWoerterbuch.Tables("staBegriffListe").Clear()
         dsWoerterbuch.Tables("staBegriffListe").AcceptChanges()
@@ -365,6 +365,8 @@ Partial Public Class frmPDFWB
 
 #Region "PDFWBG"
 
+    Private mbolLesezeichenGefunden As Boolean = False
+
     ''' <summary>
     ''' Searches the bookmark tree for a title equal to the text, and only GoTo actions are
     ''' executed. After the jump, srtLetzterSuchbegriff is highlighted when it is set, otherwise the
@@ -373,6 +375,7 @@ Partial Public Class frmPDFWB
     Private Sub StartFindLesezeichenNode(ByVal strAktBegriff As String)
         Dim bm As PDFBookmark
         Dim strTitle As String
+        mbolLesezeichenGefunden = False
         For Each bm In pdfPageView.Document.Bookmarks
             strTitle = bm.Title
             Debug.WriteLine(strTitle)
@@ -391,6 +394,9 @@ Partial Public Class frmPDFWB
                 Exit Sub
             Else
                 DoFindLesezeichenNode(bm, strAktBegriff)
+                If mbolLesezeichenGefunden Then
+                    Exit Sub
+                End If
             End If
         Next
     End Sub
@@ -411,11 +417,15 @@ Partial Public Class frmPDFWB
                         End If
                     End If
                 End If
-                ' Exit Sub leaves only this level. The caller keeps scanning its remaining
-                ' bookmarks, so a later bookmark with the same title is visited too.
+                ' The found flag makes every calling level stop scanning its remaining
+                ' bookmarks as well.
+                mbolLesezeichenGefunden = True
                 Exit Sub
             Else
                 DoFindLesezeichenNode(bm, strAktBegriff)
+                If mbolLesezeichenGefunden Then
+                    Exit Sub
+                End If
             End If
         Next
     End Sub
@@ -439,9 +449,9 @@ Partial Public Class frmPDFWB
         Dim strPattern As String = strSuchbegriff
         Dim strPatternSql As Object
 
-        ' Bracketing %, _ and [ makes Like match them literally, and quotes are doubled for the
+        ' Bracketing %, *, _ and [ makes Like match them literally, and quotes are doubled for the
         ' literal. Example: "50%" becomes "50[%]".
-        strPatternSql = Replace(Regex.Replace(strPattern, "([%_\[])", "[$1]"), "'", "''")
+        strPatternSql = Replace(Regex.Replace(strPattern, "([%*_\[])", "[$1]"), "'", "''")
 
         drr = dtBegriffVerlauf.Select("Suchbegriff Like '" & strPatternSql & "'", "")
         If drr.Length = 0 Then
