@@ -129,7 +129,7 @@ Public Class frmStart
             WebWerbungStart(Me, bgwCopyThread)
 
             If strCopyHTMLText <> "" Then
-                webStartWerbung.DocumentText = strCopyHTMLText
+                Me.Invoke(New MethodInvoker(Sub() webStartWerbung.DocumentText = strCopyHTMLText))
             Else
                 bolCloseMe = True
                 Try
@@ -137,7 +137,7 @@ Public Class frmStart
                     Dim asm As Reflection.Assembly = Reflection.Assembly.LoadFrom(Application.ExecutablePath)
 
                     Dim OutStr As System.IO.Stream = asm.GetManifestResourceStream("QuabeNor.htmlStartReader2.html")
-                    webStartWerbung.DocumentStream = OutStr
+                    Me.Invoke(New MethodInvoker(Sub() webStartWerbung.DocumentStream = OutStr))
                 Catch ex As Exception
 
                 End Try
@@ -186,6 +186,13 @@ Public Class frmStart
         webStartWerbung.ContextMenuStrip.Show(Cursor.Position)
         ' False suppresses the browser's own context menu.
         e.ReturnValue = False
+    End Sub
+
+    Private Sub webStartWerbung_DocumentCompleted(sender As Object, e As WebBrowserDocumentCompletedEventArgs) Handles webStartWerbung.DocumentCompleted
+        If webStartWerbung.Document IsNot Nothing Then
+            RemoveHandler webStartWerbung.Document.ContextMenuShowing, AddressOf WebContextMenuShowing
+            AddHandler webStartWerbung.Document.ContextMenuShowing, AddressOf WebContextMenuShowing
+        End If
     End Sub
 
     ''' <summary>
