@@ -24,7 +24,6 @@ Public Class frmStichdatum
     End Sub
 
     Private Sub butUebernehmen_Click(ByVal sender As Object, ByVal e As EventArgs) Handles butUebernehmen.Click
-        Me.Close()
         ' Only the first failing check shows a message; the date is taken over only if all checks
         ' pass.
         If DateTimePicker1.Value > Now Then
@@ -33,8 +32,10 @@ Public Class frmStichdatum
             MsgBox("Der Stichtag darf nicht vor dem " & datPUBDatenStichtag & " liegen!", MsgBoxStyle.Information)
         ElseIf datPUBLizenzStichtag < Now Then
             MsgBox("Der Stichtag darf nicht nach dem Gültigkeitsdatum der Lizenz " & datPUBLizenzStichtag & " liegen!", MsgBoxStyle.Information)
+            Me.Close()
         Else
             dtpAktuell.Value = DateTimePicker1.Value
+            Me.Close()
         End If
     End Sub
 
