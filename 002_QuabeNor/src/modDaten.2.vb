@@ -292,6 +292,7 @@ Module modDatumDaten
         drOLEDBMaster.UpdateCommand = cbOLEDBBuilder.GetUpdateCommand
         drOLEDBMaster.Update(dtUpdate)
         dtUpdate.AcceptChanges()
+        boolOK = True
         cbOLEDBBuilder.Dispose()
         drOLEDBMaster.Dispose()
       End If
@@ -400,6 +401,7 @@ Module modDatumDaten
         drOLEDBMaster.UpdateCommand = cbOLEDBBuilder.GetUpdateCommand
         drOLEDBMaster.Update(dtUpdate)
         dtUpdate.AcceptChanges()
+        boolOK = True
         cbOLEDBBuilder.Dispose()
         drOLEDBMaster.Dispose()
       End If
