@@ -1,6 +1,7 @@
 Module modDaten
     '--- Variablen ------------------------------------------------------------------------------------------------------------------------------------------------
     Dim myConn As OleDb.OleDbConnection
+    Dim strWoerterbuchGeladen As String = ""
     '--- Funktionen -----------------------------------------------------------------------------------------------------------------------------------------------
 
 #Region "Ladefunktionen"
@@ -540,7 +541,7 @@ Module modDaten
         Try
             datRox = New OleDb.OleDbDataAdapter(cmdRox)
             datRox.Fill(dtAppProduktVersionenArtikel)
-            dtAppProduktVersionen.DefaultView.Sort = "Ausgabedatum DESC"
+            dtAppProduktVersionenArtikel.DefaultView.Sort = "Ausgabedatum DESC"
             datRox.Dispose()
             cmdRox.Dispose()
         Catch ex As Exception
@@ -1661,7 +1662,7 @@ Module modDaten
         strFehler = ""
 
         'Prüfen ob Dataset bereits geladen ist? 
-        If dsWoerterbuch.Tables.Contains("staWoerterbuchProduktionInhalt") = True Then
+        If dsWoerterbuch.Tables.Contains("staWoerterbuchProduktionInhalt") = True AndAlso strWoerterbuchGeladen = If(strIDWoerterbuchProduktion, "") Then
             Return strFehler
         End If
 
@@ -1798,6 +1799,8 @@ Module modDaten
         ' closed and disposed here.
         myConn.Close()
         myConn.Dispose()
+
+        strWoerterbuchGeladen = If(strIDWoerterbuchProduktion, "")
 
         Return strFehler
     End Function
