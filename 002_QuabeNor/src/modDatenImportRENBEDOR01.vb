@@ -39,6 +39,8 @@ Module modDatenImportRENBEDOR01
             myConnRENBEDOR02.Open()
 
         Catch ex As Exception
+            If myConnRENBEDOR01 IsNot Nothing Then myConnRENBEDOR01.Dispose()
+            If myConnRENBEDOR02 IsNot Nothing Then myConnRENBEDOR02.Dispose()
             MsgBox(ex.Message, MsgBoxStyle.Critical, "RENBEDOR Reader")
             Return False
         End Try
@@ -46,6 +48,7 @@ Module modDatenImportRENBEDOR01
         ' Each routine inserts its rows on its own. If one routine throws, the tables copied
         ' before it are already filled in the target. The source path is passed on so that
         ' referenced files can be found next to the source database.
+        Try
         MakeRENBEDORAktuellSchiene(strRENBEDOR01Pfad)
 
         MakeRENBEDORAktuellStrasse(strRENBEDOR01Pfad)
@@ -71,12 +74,13 @@ Module modDatenImportRENBEDOR01
         MakeSoftwareClient()
         MakeSoftwareServer()
 
-        ' The connections are closed only here, so this point is reached only when no routine
-        ' above threw.
+        Finally
+        ' The connections are closed here whether or not a routine above threw.
         myConnRENBEDOR01.Close()
         myConnRENBEDOR01.Dispose()
         myConnRENBEDOR02.Close()
         myConnRENBEDOR02.Dispose()
+        End Try
         Return True
     End Function
 
