@@ -70,10 +70,10 @@ Module modPDFForm
         If System.IO.File.Exists(Datei) Then
             strFileExtension = System.IO.Path.GetExtension(Datei)
             strFileExtension = Replace(strFileExtension, ".", "")
-            ' The extension check is case-sensitive: ".PDF" does not match and goes to
-            ' MakeFileOpen. Every extension other than pdf and fgp is handed to MakeFileOpen
+            ' The extension check ignores case: ".PDF" matches as well. Every extension other
+            ' than pdf and fgp is handed to MakeFileOpen
             ' without the hash check.
-            If strFileExtension = "pdf" Or strFileExtension = "fgp" Then
+            If LCase(strFileExtension) = "pdf" Or LCase(strFileExtension) = "fgp" Then
                 ' The file must hash to the md5FGD value stored for the article. The case of the
                 ' hex digits is ignored. On a mismatch, nothing is opened.
                 If UCase(GetArtikelDBMD5(strID)) = UCase(MD5FileHash(strSYSDBPfad & "\" & strDatei)) Then
@@ -147,9 +147,10 @@ Module modPDFForm
                             Application.DoEvents()
                             aktfrmHaupt.Enabled = True
                             Application.DoEvents()
-
-                            bolAktPDFGetOpen = False
                         End If
+                        bolAktPDFGetOpen = False
+                        strAktPDFName = ""
+                        parentForm.Cursor = Cursors.Default
                     End Try
                 Else
                     MessageBox.Show("Die Datei entspricht nicht der Originaldatei!" & vbNewLine & vbNewLine & "Sie kann daher nicht geöffnet werden!" & vbNewLine & vbNewLine & "Mit einem Update kann die Originaldatei wieder hergestellt werden!", "RENBEDOR Reader", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -220,7 +221,7 @@ Module modPDFForm
         If System.IO.File.Exists(Datei) Then
             strFileExtension = System.IO.Path.GetExtension(Datei)
             strFileExtension = Replace(strFileExtension, ".", "")
-            If strFileExtension = "pdf" Or strFileExtension = "fgp" Then
+            If LCase(strFileExtension) = "pdf" Or LCase(strFileExtension) = "fgp" Then
                 If UCase(GetArtikelDBMD5(strID)) = UCase(MD5FileHash(strSYSDBPfad & "\" & strDatei)) Then
                     parentForm.Cursor = Cursors.WaitCursor
                     ' Any MDI child with the same title is reused. An empty strSuchen only
@@ -270,8 +271,10 @@ Module modPDFForm
                             Application.DoEvents()
                             aktfrmHaupt.Enabled = True
                             Application.DoEvents()
-                            bolAktPDFGetOpen = False
                         End If
+                        bolAktPDFGetOpen = False
+                        strAktPDFName = ""
+                        parentForm.Cursor = Cursors.Default
                     End Try
                 Else
                     MessageBox.Show("Die Datei entspricht nicht der Originaldatei!" & vbNewLine & vbNewLine & "Sie kann daher nicht geöffnet werden!" & vbNewLine & vbNewLine & "Mit einem Update kann die Originaldatei wieder hergestellt werden!", "RENBEDOR Reader", MessageBoxButtons.OK, MessageBoxIcon.Information)
