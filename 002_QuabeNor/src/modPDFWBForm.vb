@@ -67,9 +67,9 @@ Module modPDFWBForm
             ' Removes the dot so ".pdf" compares as "pdf".
             strExt = Replace(strExt, ".", "")
             ' Only "pdf" and "fgp" go through the MD5 check, compared upper-cased so hex letter
-            ' case does not matter. The extension test is case-sensitive, so "x.PDF" goes to
-            ' MakeFileOpen.
-            If strExt = "pdf" Or strExt = "fgp" Then
+            ' case does not matter. The extension test ignores case as well, so "x.PDF" is
+            ' checked too.
+            If LCase(strExt) = "pdf" Or LCase(strExt) = "fgp" Then
                 'pdf-Datei öffnen
                 'Prüfsumme, ob die Datei die Originaldatei ist
                 If UCase(GetArtikelDBMD5(strPDFKurz)) = UCase(MD5FileHash(strSYSDBPfad & "\" & strPDFName)) Then
@@ -152,17 +152,19 @@ Module modPDFWBForm
                         parentForm.Cursor = Cursors.Default
 
                     Catch ex As Exception
-                        ' On failure the layout and main window are restored and bolAktPDFGetOpen
-                        ' is cleared, but only when aktfrmHaupt exists.
+                        ' On failure the layout and main window are restored when aktfrmHaupt
+                        ' exists; the cursor, bolAktPDFGetOpen and strAktPDFName are always reset.
                         MessageBox.Show(ex.Message, "RENBEDOR Reader", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        parentForm.Cursor = Cursors.Default
+                        strAktPDFName = ""
                         'Programm wieder aktivieren
                         If Not IsNothing(aktfrmHaupt) Then
                             aktfrmHaupt.ResumeLayout()
                             Application.DoEvents()
                             aktfrmHaupt.Enabled = True
                             Application.DoEvents()
-                            bolAktPDFGetOpen = False
                         End If
+                        bolAktPDFGetOpen = False
                     End Try
                 Else
                     MessageBox.Show("Die Datei entspricht nicht der Originaldatei!" & vbNewLine & _
