@@ -65,7 +65,9 @@ Module modSuchen
 
         Catch ex As Exception
             MsgBox(ex.Message)
-            Exit Try
+            myConn.Close()
+            myConn.Dispose()
+            Return strError
         Finally
             myAdapter.Dispose()
             myCmd.Dispose()
@@ -505,6 +507,7 @@ Module modSuchen
             Return strError
         End Try
 
+        Try
         ' Only asterisks become wildcards here. Spaces stay, so the phrase must occur with its
         ' spaces. Example: " Bau werk* " becomes "Bau werk%" and then "Bau werk([%])".
         strSearchLike = Trim(strSearch)
@@ -563,8 +566,7 @@ Module modSuchen
             myRow.Item("intInhaltAnzahl") = 0
             myRow.Item("strSnippet") = ""
 
-            ' strSearchLike is used unchanged as a regular expression pattern. An invalid pattern
-            ' makes Regex throw ArgumentException.
+            ' strSearchLike is counted as literal text, not as a regular expression pattern.
             myRow.Item("intInhaltAnzahl") = CountSearchPhrase(strSearchLike, myRow.Item("Inhalt"))
             myRow.Item("strSnippet") = GetSnippet(strSearchLike, myRow.Item("Inhalt"))
 
@@ -752,8 +754,10 @@ Module modSuchen
 
         tabGesamt.AcceptChanges()
 
-        myConn.Close()
-        myConn.Dispose()
+        Finally
+            myConn.Close()
+            myConn.Dispose()
+        End Try
 
         Return strError
 
@@ -767,7 +771,7 @@ Module modSuchen
 
     Private Function CountSearchPhrase(ByVal strSearch As String, ByVal strFind As String) As Integer
         ' Counts non-overlapping, case-insensitive matches. "aa" in "aaaa" gives 2.
-        Dim myMatches As MatchCollection = Regex.Matches(strFind, strSearch, RegexOptions.IgnoreCase)
+        Dim myMatches As MatchCollection = Regex.Matches(strFind, Regex.Escape(strSearch), RegexOptions.IgnoreCase)
         Return myMatches.Count
 
     End Function
@@ -824,20 +828,19 @@ Module modSuchen
             strText = strTextEnd & strText
 
             Return strText
-        Else
-            strText = strText.Substring(0, 150)     'also 150 Zeichen
         End If
 
 
         'Teil ab dem 150. Zeichen abtrennen
         Dim strStart As String
         strStart = strText.Substring(150, strText.Length - 150)
+        strText = strText.Substring(0, 150)     'also 150 Zeichen
 
         'Bis zum nächsten Leerzeichen gehen
         longLeerstelle = strStart.IndexOf(" ") 'nächste Leerstelle von 150 aus gesehen
 
         If longLeerstelle > 0 And longLeerstelle < 15 Then
-            strStart = strStart.Substring(longLeerstelle, strStart.Length - longLeerstelle)
+            strStart = strStart.Substring(0, longLeerstelle)
         Else
             strStart = ""
         End If
@@ -901,7 +904,8 @@ Module modSuchen
             myAdapter = New OleDbDataAdapter(myCmd)
             myAdapter.Fill(dtSearchIndexWB)
         Catch ex As Exception
-            ' A failed query is not reported, and an empty string is returned.
+            ' A failed query returns its message as the error string.
+            strError = ex.Message
             Exit Try
         Finally
             myAdapter.Dispose()
