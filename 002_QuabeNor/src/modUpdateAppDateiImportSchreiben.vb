@@ -128,20 +128,25 @@ Module modUpdateAppDateiImportSchreiben
                     'In File umwandeln
                     Dim inputStream As IO.Stream = _
                         IO.File.Open(tmpFilename, IO.FileMode.Open, IO.FileAccess.Read)
-                    Dim outputStream As IO.Stream = _
-                        IO.File.Open(strFilenameNew, IO.FileMode.Create, IO.FileAccess.Write)
+                    Dim outputStream As IO.Stream = Nothing
+                    Try
+                        outputStream = _
+                            IO.File.Open(strFilenameNew, IO.FileMode.Create, IO.FileAccess.Write)
 
-                    ' The temporary file is copied into the target in 1024-byte chunks. The loop
-                    ' ends when Read returns 0.
-                    Dim buffer(1023) As Byte
-                    Dim bytesRead As Integer = buffer.Length
-                    While True
-                        bytesRead = inputStream.Read(buffer, 0, bytesRead)
-                        If bytesRead = 0 Then Exit While
-                        outputStream.Write(buffer, 0, bytesRead)
-                    End While
-                    inputStream.Close()
-                    outputStream.Close()
+                        ' The temporary file is copied into the target in 1024-byte chunks. The loop
+                        ' ends when Read returns 0.
+                        Dim buffer(1023) As Byte
+                        Dim bytesRead As Integer = buffer.Length
+                        While True
+                            bytesRead = inputStream.Read(buffer, 0, bytesRead)
+                            If bytesRead = 0 Then Exit While
+                            outputStream.Write(buffer, 0, bytesRead)
+                        End While
+                    Finally
+                        inputStream.Close()
+                        If outputStream IsNot Nothing Then outputStream.Close()
+                        If IO.File.Exists(tmpFilename) Then IO.File.Delete(tmpFilename)
+                    End Try
 
                     IO.File.SetAttributes(strFilenameNew, CType(0, IO.FileAttributes))
 
