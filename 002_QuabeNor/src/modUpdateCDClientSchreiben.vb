@@ -46,6 +46,9 @@ Module modUpdateCDClientSchreiben
             myConnSeitenIndex.Open()
         Catch ex As Exception
             MsgBox(ex.Message)
+            If myConnData IsNot Nothing Then myConnData.Dispose()
+            If myConnIndex IsNot Nothing Then myConnIndex.Dispose()
+            If myConnSeitenIndex IsNot Nothing Then myConnSeitenIndex.Dispose()
             Exit Function
         End Try
         dsUpdate = dsClientUPDaten
@@ -54,19 +57,23 @@ Module modUpdateCDClientSchreiben
         ' Each step writes its rows after the rows they refer to. Product groups come first. Then
         ' come tables of contents and structures, which carry IDProduktgruppe, and article groups.
         ' The two current-news tables carry IDArtikelgruppe and come last.
-        WriteProduktgruppe()
-        WriteInhalt()
-        WriteStruktur()
-        WriteArtikelgruppe()
-        WriteAktuellStrasse()
-        WriteAktuellSchiene()
-        ' The connections are closed only here, after all six steps have returned.
-        myConnData.Close()
-        myConnIndex.Close()
-        myConnSeitenIndex.Close()
-        myConnData.Dispose()
-        myConnIndex.Dispose()
-        myConnSeitenIndex.Dispose()
+        Try
+            WriteProduktgruppe()
+            WriteInhalt()
+            WriteStruktur()
+            WriteArtikelgruppe()
+            WriteAktuellStrasse()
+            WriteAktuellSchiene()
+            WriteUpdateCDClient = True
+        Finally
+            ' The connections are closed here, after all six steps have returned or one has failed.
+            myConnData.Close()
+            myConnIndex.Close()
+            myConnSeitenIndex.Close()
+            myConnData.Dispose()
+            myConnIndex.Dispose()
+            myConnSeitenIndex.Dispose()
+        End Try
     End Function
 
     ''' <summary>
@@ -109,23 +116,31 @@ Module modUpdateCDClientSchreiben
         Dim strFileNameDest As String = strFilename & ".tmp"
 
         myFileSourceStream = IO.File.Open(strAktCDPfad & "\" & strFilename, IO.FileMode.Open, IO.FileAccess.Read)
-        ' FileMode.Create truncates an existing destination file, so a file from an earlier update
-        ' is replaced, not extended.
-        myFileDestStream = IO.File.Open(strSYSDBPfad & "\" & strFilename, IO.FileMode.Create, IO.FileAccess.Write)
+        Try
+            ' FileMode.Create truncates an existing temporary file, so a leftover from an earlier
+            ' update is replaced, not extended.
+            myFileDestStream = IO.File.Open(strSYSDBPfad & "\" & strFileNameDest, IO.FileMode.Create, IO.FileAccess.Write)
+            Try
+                ' Copies in chunks of at most 1024 bytes. Read may return fewer bytes than requested, and
+                ' that count becomes the request size for later reads. Chunks therefore never grow again,
+                ' but the copy stays complete. Read returns 0 only at the end of the stream.
+                Do
+                    bufferlen = myFileSourceStream.Read(buffer, 0, bufferlen) 'in den Puffer einlesen
+                    If bufferlen = 0 Then Exit Do 'Schleife verlassen, falls kein Byte gelesen werden konnten
+                    myFileDestStream.Write(buffer, 0, bufferlen) 'Puffer ausgeben
+                Loop
+            Finally
+                myFileDestStream.Close()
+                myFileDestStream.Dispose()
+            End Try
+        Finally
+            myFileSourceStream.Close()
+            myFileSourceStream.Dispose()
+        End Try
 
-        ' Copies in chunks of at most 1024 bytes. Read may return fewer bytes than requested, and
-        ' that count becomes the request size for later reads. Chunks therefore never grow again,
-        ' but the copy stays complete. Read returns 0 only at the end of the stream.
-        Do
-            bufferlen = myFileSourceStream.Read(buffer, 0, bufferlen) 'in den Puffer einlesen
-            If bufferlen = 0 Then Exit Do 'Schleife verlassen, falls kein Byte gelesen werden konnten
-            myFileDestStream.Write(buffer, 0, bufferlen) 'Puffer ausgeben
-        Loop
-        myFileSourceStream.Close()
-        myFileDestStream.Close()
-        myFileSourceStream.Dispose()
-        myFileDestStream.Dispose()
-
+        ' The existing file is replaced only after the copy has completed.
+        If IO.File.Exists(strSYSDBPfad & "\" & strFilename) Then IO.File.Delete(strSYSDBPfad & "\" & strFilename)
+        IO.File.Move(strSYSDBPfad & "\" & strFileNameDest, strSYSDBPfad & "\" & strFilename)
         IO.File.SetAttributes(strSYSDBPfad & "\" & strFilename, FileAttribute.Normal)
         subMeldung("Datei " & strTitel & " korrekt übertragen")
         ' strIDIndex is set only after a successful copy; on every failure it stays "". Callers
