@@ -73,6 +73,7 @@ Module modUpdateClientAbgleich
         ' all queries and is closed only here.
         myConnData.Close()
         myConnData.Dispose()
+        GetUpdateClientDaten = True
 
     End Function
 
