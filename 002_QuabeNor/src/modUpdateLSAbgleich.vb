@@ -133,10 +133,10 @@ Module modUpdateLSAbgleich
               drClient(dcClient.ColumnName) = False
               drClient.EndEdit()
             End If
-            If IsDBNull(drClient(dcClient.ColumnName)) Then
-              drClient.BeginEdit()
-              drClient(dcClient.ColumnName) = False
-              drClient.EndEdit()
+            If IsDBNull(drServer(dcClient.ColumnName)) Then
+              drServer.BeginEdit()
+              drServer(dcClient.ColumnName) = False
+              drServer.EndEdit()
             End If
           End If
           If dcClient.DataType.ToString = "System.String" Then
@@ -154,12 +154,12 @@ Module modUpdateLSAbgleich
               drServer.EndEdit()
             End If
           End If
-          ' Two nulls mean no difference. A null on exactly one side counts as a change, and two
-          ' non-null values are compared with <>.
+          ' Two nulls mean no difference. A null on exactly one side counts as a change, except a
+          ' null server date, and two non-null values are compared with <>.
           If IsDBNull(drClient(dcClient.ColumnName)) And IsDBNull(drServer(dcClient.ColumnName)) Then
           Else
             If IsDBNull(drServer(dcClient.ColumnName)) Then
-              If Not IsDBNull(drClient(dcClient.ColumnName)) Then
+              If Not IsDBNull(drClient(dcClient.ColumnName)) And dcClient.DataType.ToString <> "System.DateTime" Then
                 blnChanges = True
               End If
             Else
@@ -274,10 +274,10 @@ Module modUpdateLSAbgleich
               drClient(dcClient.ColumnName) = False
               drClient.EndEdit()
             End If
-            If IsDBNull(drClient(dcClient.ColumnName)) Then
-              drClient.BeginEdit()
-              drClient(dcClient.ColumnName) = False
-              drClient.EndEdit()
+            If IsDBNull(drServer(dcClient.ColumnName)) Then
+              drServer.BeginEdit()
+              drServer(dcClient.ColumnName) = False
+              drServer.EndEdit()
             End If
           End If
           If dcClient.DataType.ToString = "System.String" Then
@@ -295,7 +295,7 @@ Module modUpdateLSAbgleich
           If IsDBNull(drClient(dcClient.ColumnName)) And IsDBNull(drServer(dcClient.ColumnName)) Then
           Else
             If IsDBNull(drServer(dcClient.ColumnName)) Then
-              If Not IsDBNull(drClient(dcClient.ColumnName)) Then
+              If Not IsDBNull(drClient(dcClient.ColumnName)) And dcClient.DataType.ToString <> "System.DateTime" Then
                 blnChanges = True
               End If
             Else
@@ -379,10 +379,10 @@ Module modUpdateLSAbgleich
               drClient(dcClient.ColumnName) = False
               drClient.EndEdit()
             End If
-            If IsDBNull(drClient(dcClient.ColumnName)) Then
-              drClient.BeginEdit()
-              drClient(dcClient.ColumnName) = False
-              drClient.EndEdit()
+            If IsDBNull(drServer(dcClient.ColumnName)) Then
+              drServer.BeginEdit()
+              drServer(dcClient.ColumnName) = False
+              drServer.EndEdit()
             End If
           End If
           If dcClient.DataType.ToString = "System.String" Then
@@ -400,7 +400,7 @@ Module modUpdateLSAbgleich
           If IsDBNull(drClient(dcClient.ColumnName)) And IsDBNull(drServer(dcClient.ColumnName)) Then
           Else
             If IsDBNull(drServer(dcClient.ColumnName)) Then
-              If Not IsDBNull(drClient(dcClient.ColumnName)) Then
+              If Not IsDBNull(drClient(dcClient.ColumnName)) And dcClient.DataType.ToString <> "System.DateTime" Then
                 blnChanges = True
               End If
             Else
@@ -484,10 +484,10 @@ Module modUpdateLSAbgleich
               drClient(dcClient.ColumnName) = False
               drClient.EndEdit()
             End If
-            If IsDBNull(drClient(dcClient.ColumnName)) Then
-              drClient.BeginEdit()
-              drClient(dcClient.ColumnName) = False
-              drClient.EndEdit()
+            If IsDBNull(drServer(dcClient.ColumnName)) Then
+              drServer.BeginEdit()
+              drServer(dcClient.ColumnName) = False
+              drServer.EndEdit()
             End If
           End If
           If dcClient.DataType.ToString = "System.String" Then
@@ -505,7 +505,7 @@ Module modUpdateLSAbgleich
           If IsDBNull(drClient(dcClient.ColumnName)) And IsDBNull(drServer(dcClient.ColumnName)) Then
           Else
             If IsDBNull(drServer(dcClient.ColumnName)) Then
-              If Not IsDBNull(drClient(dcClient.ColumnName)) Then
+              If Not IsDBNull(drClient(dcClient.ColumnName)) And dcClient.DataType.ToString <> "System.DateTime" Then
                 blnChanges = True
               End If
             Else
@@ -607,10 +607,10 @@ Module modUpdateLSAbgleich
               drClient(dcClient.ColumnName) = False
               drClient.EndEdit()
             End If
-            If IsDBNull(drClient(dcClient.ColumnName)) Then
-              drClient.BeginEdit()
-              drClient(dcClient.ColumnName) = False
-              drClient.EndEdit()
+            If IsDBNull(drServer(dcClient.ColumnName)) Then
+              drServer.BeginEdit()
+              drServer(dcClient.ColumnName) = False
+              drServer.EndEdit()
             End If
           End If
           If dcClient.DataType.ToString = "System.String" Then
@@ -628,7 +628,7 @@ Module modUpdateLSAbgleich
           If IsDBNull(drClient(dcClient.ColumnName)) And IsDBNull(drServer(dcClient.ColumnName)) Then
           Else
             If IsDBNull(drServer(dcClient.ColumnName)) Then
-              If Not IsDBNull(drClient(dcClient.ColumnName)) Then
+              If Not IsDBNull(drClient(dcClient.ColumnName)) And dcClient.DataType.ToString <> "System.DateTime" Then
                 blnChanges = True
               End If
             Else
@@ -727,10 +727,10 @@ Module modUpdateLSAbgleich
               drClient(dcClient.ColumnName) = False
               drClient.EndEdit()
             End If
-            If IsDBNull(drClient(dcClient.ColumnName)) Then
-              drClient.BeginEdit()
-              drClient(dcClient.ColumnName) = False
-              drClient.EndEdit()
+            If IsDBNull(drServer(dcClient.ColumnName)) Then
+              drServer.BeginEdit()
+              drServer(dcClient.ColumnName) = False
+              drServer.EndEdit()
             End If
           End If
           If dcClient.DataType.ToString = "System.String" Then
@@ -748,7 +748,7 @@ Module modUpdateLSAbgleich
           If IsDBNull(drClient(dcClient.ColumnName)) And IsDBNull(drServer(dcClient.ColumnName)) Then
           Else
             If IsDBNull(drServer(dcClient.ColumnName)) Then
-              If Not IsDBNull(drClient(dcClient.ColumnName)) Then
+              If Not IsDBNull(drClient(dcClient.ColumnName)) And dcClient.DataType.ToString <> "System.DateTime" Then
                 blnChanges = True
               End If
             Else
@@ -832,10 +832,10 @@ Module modUpdateLSAbgleich
               drClient(dcClient.ColumnName) = False
               drClient.EndEdit()
             End If
-            If IsDBNull(drClient(dcClient.ColumnName)) Then
-              drClient.BeginEdit()
-              drClient(dcClient.ColumnName) = False
-              drClient.EndEdit()
+            If IsDBNull(drServer(dcClient.ColumnName)) Then
+              drServer.BeginEdit()
+              drServer(dcClient.ColumnName) = False
+              drServer.EndEdit()
             End If
           End If
           If dcClient.DataType.ToString = "System.String" Then
@@ -853,7 +853,7 @@ Module modUpdateLSAbgleich
           If IsDBNull(drClient(dcClient.ColumnName)) And IsDBNull(drServer(dcClient.ColumnName)) Then
           Else
             If IsDBNull(drServer(dcClient.ColumnName)) Then
-              If Not IsDBNull(drClient(dcClient.ColumnName)) Then
+              If Not IsDBNull(drClient(dcClient.ColumnName)) And dcClient.DataType.ToString <> "System.DateTime" Then
                 blnChanges = True
               End If
             Else
@@ -936,10 +936,10 @@ Module modUpdateLSAbgleich
               drClient(dcClient.ColumnName) = False
               drClient.EndEdit()
             End If
-            If IsDBNull(drClient(dcClient.ColumnName)) Then
-              drClient.BeginEdit()
-              drClient(dcClient.ColumnName) = False
-              drClient.EndEdit()
+            If IsDBNull(drServer(dcClient.ColumnName)) Then
+              drServer.BeginEdit()
+              drServer(dcClient.ColumnName) = False
+              drServer.EndEdit()
             End If
           End If
           If dcClient.DataType.ToString = "System.String" Then
@@ -957,7 +957,7 @@ Module modUpdateLSAbgleich
           If IsDBNull(drClient(dcClient.ColumnName)) And IsDBNull(drServer(dcClient.ColumnName)) Then
           Else
             If IsDBNull(drServer(dcClient.ColumnName)) Then
-              If Not IsDBNull(drClient(dcClient.ColumnName)) Then
+              If Not IsDBNull(drClient(dcClient.ColumnName)) And dcClient.DataType.ToString <> "System.DateTime" Then
                 blnChanges = True
               End If
             Else
