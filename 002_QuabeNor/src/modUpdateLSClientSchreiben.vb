@@ -59,9 +59,13 @@ Module modUpdateLSClientSchreiben
 
         Catch ex As Exception
             MsgBox(ex.Message)
+            If myConnData IsNot Nothing Then myConnData.Dispose()
+            If myConnIndex IsNot Nothing Then myConnIndex.Dispose()
+            If myConnSeitenIndex IsNot Nothing Then myConnSeitenIndex.Dispose()
             Exit Function
         End Try
 
+        Try
         ' The helpers read these fields instead of parameters, so they have to be assigned before
         ' the first Write* call.
         dsUpdate = dsClientUPDaten
@@ -87,20 +91,23 @@ Module modUpdateLSClientSchreiben
         ' (IDProduktgruppenStruktur) and version articles (IDProduktVersion), then article groups
         ' (IDProduktgruppe), their articles (IDArtikelgruppe), and last the two news tables, which
         ' also carry IDArtikelgruppe. Keep this order when adding steps.
-        Call WriteProduktgruppe()
-        Call WriteInhalt()
-        Call WriteStruktur()
-        Call WriteArtikelgruppe()
-        Call WriteAktuellStrasse()
-        Call WriteAktuellSchiene()
-
-        ' Closed only after the last step, because every helper uses the open connections.
-        myConnData.Close()
-        myConnIndex.Close()
-        myConnSeitenIndex.Close()
-        myConnData.Dispose()
-        myConnIndex.Dispose()
-        myConnSeitenIndex.Dispose()
+            Call WriteProduktgruppe()
+            Call WriteInhalt()
+            Call WriteStruktur()
+            Call WriteArtikelgruppe()
+            Call WriteAktuellStrasse()
+            Call WriteAktuellSchiene()
+            WriteUpdateLSClient = True
+        Finally
+            ' Closed only after the last step has run or a step has thrown, because every helper
+            ' uses the open connections.
+            myConnData.Close()
+            myConnIndex.Close()
+            myConnSeitenIndex.Close()
+            myConnData.Dispose()
+            myConnIndex.Dispose()
+            myConnSeitenIndex.Dispose()
+        End Try
 
     End Function
     ''' <summary>
@@ -146,38 +153,48 @@ Module modUpdateLSClientSchreiben
             WriteFile.strMeldung = "Datei " & strTitel & " ist nicht vorhanden"
         Else
             Dim strTmpFilename As String = strFilename & ".tmp"
-            Dim fromStream As Stream = System.IO.File.Open(strAktServerPfad & "\" & strFilename, FileMode.Open, FileAccess.Read)
-            ' FileMode.Create truncates an existing file, so the old local copy is gone as soon as
-            ' this opens.
-            Dim toStream As Stream = System.IO.File.Open(strAktOfflinePfad & "\" & strFilename, FileMode.Create, FileAccess.Write)
-            ' An upper bound of 1023 gives a 1024-byte buffer. count starts at that size, so the
-            ' first Read asks for a full block.
-            Dim bytes = New Byte(1023) {}
-            Dim count As Int32 = bytes.Length
-            Do
-                ' Read returns 0 only at end of stream, which ends the loop. The number read also
-                ' becomes the next request size, so after a short read of e.g. 300 bytes the
-                ' following reads ask for at most 300.
-                count = fromStream.Read(bytes, 0, count)
-                If count = 0 Then
-                    Exit Do
-                End If
-                toStream.Write(bytes, 0, count)
-            Loop
-            fromStream.Close()
-            toStream.Close()
-            fromStream.Dispose()
-            toStream.Dispose()
+            Dim fromStream As Stream = Nothing
+            Dim toStream As Stream = Nothing
+            Try
+                fromStream = System.IO.File.Open(strAktServerPfad & "\" & strFilename, FileMode.Open, FileAccess.Read)
+                ' FileMode.Create truncates an existing file, so the old local copy is gone as soon as
+                ' this opens.
+                toStream = System.IO.File.Open(strAktOfflinePfad & "\" & strFilename, FileMode.Create, FileAccess.Write)
+                ' An upper bound of 1023 gives a 1024-byte buffer. count starts at that size, so the
+                ' first Read asks for a full block.
+                Dim bytes = New Byte(1023) {}
+                Dim count As Int32 = bytes.Length
+                Do
+                    ' Read returns 0 only at end of stream, which ends the loop. The number read also
+                    ' becomes the next request size, so after a short read of e.g. 300 bytes the
+                    ' following reads ask for at most 300.
+                    count = fromStream.Read(bytes, 0, count)
+                    If count = 0 Then
+                        Exit Do
+                    End If
+                    toStream.Write(bytes, 0, count)
+                Loop
+                fromStream.Close()
+                toStream.Close()
+                fromStream.Dispose()
+                toStream.Dispose()
 
-            ' Sets the copy's attributes to Normal, clearing read-only, hidden or archive flags on
-            ' it.
-            System.IO.File.SetAttributes(strAktOfflinePfad & "\" & strFilename, FileAttribute.Normal)
-            Call subMeldung("Datei " & strTitel & " korrekt übertragen")
+                ' Sets the copy's attributes to Normal, clearing read-only, hidden or archive flags on
+                ' it.
+                System.IO.File.SetAttributes(strAktOfflinePfad & "\" & strFilename, FileAttribute.Normal)
+                Call subMeldung("Datei " & strTitel & " korrekt übertragen")
 
-            ' Set only on this path. On both failure paths strIDIndex stays empty and strMeldung
-            ' holds the reason.
-            WriteFile.strIDIndex = strIDIndex
-            WriteFile.strMeldung = ""
+                ' Set only on this path. On the failure paths strIDIndex stays empty and strMeldung
+                ' holds the reason.
+                WriteFile.strIDIndex = strIDIndex
+                WriteFile.strMeldung = ""
+            Catch ex As Exception
+                Call subMeldung(ex.Message)
+                WriteFile.strMeldung = ex.Message
+            Finally
+                If fromStream IsNot Nothing Then fromStream.Dispose()
+                If toStream IsNot Nothing Then toStream.Dispose()
+            End Try
         End If
 
     End Function
@@ -446,7 +463,7 @@ Module modUpdateLSClientSchreiben
                     MyDataAdapter.Fill(tblMain)
 
                 Catch ex As Exception
-                    MsgBox(ex.Message)
+                    Throw
 
                 Finally
                     ' Objekte freigeben
@@ -634,7 +651,7 @@ Module modUpdateLSClientSchreiben
                         MyDataAdapter.Fill(tblMain)
 
                     Catch ex As Exception
-                        MsgBox(ex.Message)
+                        Throw
 
                     Finally
                         ' Objekte freigeben
@@ -786,7 +803,7 @@ Module modUpdateLSClientSchreiben
                     MyDataAdapter.Fill(tblMain)
 
                 Catch ex As Exception
-                    MsgBox(ex.Message)
+                    Throw
 
                 Finally
                     ' Objekte freigeben
@@ -950,7 +967,7 @@ Module modUpdateLSClientSchreiben
                     MyDataAdapter.Fill(tblMain)
 
                 Catch ex As Exception
-                    MsgBox(ex.Message)
+                    Throw
 
                 Finally
                     ' Objekte freigeben
@@ -1075,7 +1092,7 @@ Module modUpdateLSClientSchreiben
                     MyDataAdapter.Fill(tblMain)
 
                 Catch ex As Exception
-                    MsgBox(ex.Message)
+                    Throw
 
                 Finally
                     ' Objekte freigeben
@@ -1221,7 +1238,7 @@ Module modUpdateLSClientSchreiben
                         MyDataAdapter.Fill(tblMain)
 
                     Catch ex As Exception
-                        MsgBox(ex.Message)
+                        Throw
 
                     Finally
                         ' Objekte freigeben
@@ -1369,7 +1386,7 @@ Module modUpdateLSClientSchreiben
                         MyDataAdapter.Fill(tblMain)
 
                     Catch ex As Exception
-                        MsgBox(ex.Message)
+                        Throw
 
                     Finally
                         ' Objekte freigeben
@@ -1519,7 +1536,7 @@ Module modUpdateLSClientSchreiben
                     MyDataAdapter.Fill(tblMain)
 
                 Catch ex As Exception
-                    MsgBox(ex.Message)
+                    Throw
 
                 Finally
                     ' Objekte freigeben
@@ -1666,7 +1683,7 @@ Module modUpdateLSClientSchreiben
                         MyDataAdapter.Fill(tblMain)
 
                     Catch ex As Exception
-                        MsgBox(ex.Message)
+                        Throw
 
                     Finally
                         ' Objekte freigeben
@@ -1833,7 +1850,7 @@ Module modUpdateLSClientSchreiben
                         MyDataAdapter.Fill(tblMain)
 
                     Catch ex As Exception
-                        MsgBox(ex.Message)
+                        Throw
 
                     Finally
                         ' Objekte freigeben
@@ -1999,7 +2016,7 @@ Module modUpdateLSClientSchreiben
                         MyDataAdapter.Fill(tblMain)
 
                     Catch ex As Exception
-                        MsgBox(ex.Message)
+                        Throw
 
                     Finally
                         ' Objekte freigeben
