@@ -2,6 +2,7 @@ Module modUpdateLSServerAbgleich
 
     Private myConnData As OleDb.OleDbConnection
     Private dsUpdate As DataSet
+    Private blnQueryFehler As Boolean
 
     Public Function GetUpdateLSServerDaten(ByRef dsCDDaten As DataSet, ByVal strServerPfad As String) As Boolean
         Dim strConnectionCDData As String
@@ -19,6 +20,7 @@ Module modUpdateLSServerAbgleich
         End Try
 
         dsUpdate = dsCDDaten
+        blnQueryFehler = False
 
         'In der Tabelle staLizenzen werden alle Kunden des Rapports verwaltet
         WriteLizenzen()
@@ -38,7 +40,7 @@ Module modUpdateLSServerAbgleich
         myConnData.Close()
         myConnData.Dispose()
 
-        GetUpdateLSServerDaten = True
+        GetUpdateLSServerDaten = Not blnQueryFehler
     End Function
 
     Private Function WriteLizenzen() As String
@@ -59,6 +61,7 @@ Module modUpdateLSServerAbgleich
             dAdapter.Fill(dsUpdate, "staLizenzen")
         Catch ex As Exception
             MsgBox(ex.Message)
+            blnQueryFehler = True
         Finally
             dAdapter.Dispose()
             myCommand.Dispose()
@@ -86,6 +89,7 @@ Module modUpdateLSServerAbgleich
             dAdapter.Fill(dsUpdate, "vgProduktgruppe")
         Catch ex As Exception
             MsgBox(ex.Message)
+            blnQueryFehler = True
         Finally
             dAdapter.Dispose()
             myCommand.Dispose()
@@ -111,6 +115,7 @@ Module modUpdateLSServerAbgleich
             dAdapter.Fill(dsUpdate, "staCDProduktion")
         Catch ex As Exception
             MsgBox(ex.Message)
+            blnQueryFehler = True
         Finally
             dAdapter.Dispose()
             myCommand.Dispose()
@@ -135,6 +140,7 @@ Module modUpdateLSServerAbgleich
             dAdapter.Fill(dsUpdate, "staProduktgruppenstruktur")
         Catch ex As Exception
             MsgBox(ex.Message)
+            blnQueryFehler = True
         Finally
             dAdapter.Dispose()
             myCommand.Dispose()
@@ -153,6 +159,7 @@ Module modUpdateLSServerAbgleich
             dAdapter.Fill(dsUpdate, "staProduktgruppenstrukturAusnahmen")
         Catch ex As Exception
             MsgBox(ex.Message)
+            blnQueryFehler = True
         Finally
             dAdapter.Dispose()
             myCommand.Dispose()
@@ -172,6 +179,7 @@ Module modUpdateLSServerAbgleich
             dAdapter.Fill(dsUpdate, "staProduktVersionen")
         Catch ex As Exception
             MsgBox(ex.Message)
+            blnQueryFehler = True
         Finally
             dAdapter.Dispose()
             myCommand.Dispose()
@@ -188,6 +196,7 @@ Module modUpdateLSServerAbgleich
             dAdapter.Fill(dsUpdate, "staProduktVersionenArtikel")
         Catch ex As Exception
             MsgBox(ex.Message)
+            blnQueryFehler = True
         Finally
             dAdapter.Dispose()
             myCommand.Dispose()
@@ -211,6 +220,7 @@ Module modUpdateLSServerAbgleich
             dAdapter.Fill(dsUpdate, "staProduktgruppenArtikelgruppen")
         Catch ex As Exception
             MsgBox(ex.Message)
+            blnQueryFehler = True
         Finally
             dAdapter.Dispose()
             myCommand.Dispose()
@@ -229,6 +239,7 @@ Module modUpdateLSServerAbgleich
             dAdapter.Fill(dsUpdate, "staProduktgruppenArtikelgruppenArtikel")
         Catch ex As Exception
             MsgBox(ex.Message)
+            blnQueryFehler = True
         Finally
             dAdapter.Dispose()
             myCommand.Dispose()
@@ -254,6 +265,7 @@ Module modUpdateLSServerAbgleich
             dAdapter.Fill(dsUpdate, "pubRENBEDORAktuellStrasse")
         Catch ex As Exception
             MsgBox(ex.Message)
+            blnQueryFehler = True
         Finally
             dAdapter.Dispose()
             myCommand.Dispose()
@@ -280,6 +292,7 @@ Module modUpdateLSServerAbgleich
             dAdapter.Fill(dsUpdate, "pubRENBEDORAktuellSchiene")
         Catch ex As Exception
             MsgBox(ex.Message)
+            blnQueryFehler = True
         Finally
             dAdapter.Dispose()
             myCommand.Dispose()
