@@ -261,6 +261,7 @@ Module modUpdateServerClientSchreiben
       If UpDaten.bolInOrdnung = True Then
         subMeldung("Download von " & GetFileSizeKB(UpDaten.dblFileSize) & " für die Datei " & UpDaten.strName)
       Else
+        W.strMeldung = "Fehlerhafte Übertragung"
         GoTo Nochmal
       End If
 
@@ -459,33 +460,40 @@ Module modUpdateServerClientSchreiben
         ' The data goes to a temporary file first; the file under the final name is touched only
         ' after the size check passes.
         Dim TmpFilename As String = strFilenameNew & ".tmp"
-        ' ContentLength is the body length the server declared and drives only the progress text.
+        ' ContentLength is the body length the server declared, or the metadata size when none is
+        ' declared, and drives only the progress text.
         ' The completeness check below compares against the metadata size instead.
         Dim FileSize As Long = httpRes.ContentLength
+        If FileSize <= 0 Then FileSize = CLng(UpDaten.dblFileSize)
         Dim outFile As New FileStream(TmpFilename, FileMode.Create)
         Dim intProzent As Long
-        Do
-          Dim chunk(4095) As Byte
-          ' Read may return fewer than 4096 bytes, so only intCnt bytes are written. A result of 0
-          ' means the body has ended.
-          intCnt = httpRes.GetResponseStream.Read(chunk, 0, 4096)
-          If intCnt = 0 Then
-            Exit Do
-          End If
-          intCntGes = intCntGes + intCnt
-          ' "/" divides in floating point and the assignment to Long rounds. For example, 1000 of
-          ' 3000 bytes gives 33.33 and shows 33 %.
-          intProzent = (intCntGes * 100) / FileSize
-          ' Sizes appear in kB as bytes / 1024, rounded to whole numbers with the current
-          ' culture's group separator. For example, 1536000 bytes shows as 1500 kB.
-          frmAktLokalWebUpdate.strCopyPgbDetailFileText = "Download " & FormatNumber(intCntGes / 1024, 0, TriState.True, TriState.True, TriState.True) & " kB von " & FormatNumber(FileSize / 1024, 0, TriState.True, TriState.True, TriState.True) & "kB (" & intProzent & "%)"
-          frmAktLokalWebUpdate.intCopyPgbDetailFileValue = intProzent
-          bgwAktCopyThread.ReportProgress(0)
-          System.Windows.Forms.Application.DoEvents()
-          outFile.Write(chunk, 0, intCnt)
-        Loop
-        httpRes.GetResponseStream.Close()
-        outFile.Close()
+        Try
+          Do
+            Dim chunk(4095) As Byte
+            ' Read may return fewer than 4096 bytes, so only intCnt bytes are written. A result of 0
+            ' means the body has ended.
+            intCnt = httpRes.GetResponseStream.Read(chunk, 0, 4096)
+            If intCnt = 0 Then
+              Exit Do
+            End If
+            intCntGes = intCntGes + intCnt
+            ' "/" divides in floating point and the assignment to Long rounds. For example, 1000 of
+            ' 3000 bytes gives 33.33 and shows 33 %.
+            If FileSize > 0 Then
+              intProzent = (intCntGes * 100) / FileSize
+            End If
+            ' Sizes appear in kB as bytes / 1024, rounded to whole numbers with the current
+            ' culture's group separator. For example, 1536000 bytes shows as 1500 kB.
+            frmAktLokalWebUpdate.strCopyPgbDetailFileText = "Download " & FormatNumber(intCntGes / 1024, 0, TriState.True, TriState.True, TriState.True) & " kB von " & FormatNumber(FileSize / 1024, 0, TriState.True, TriState.True, TriState.True) & "kB (" & intProzent & "%)"
+            frmAktLokalWebUpdate.intCopyPgbDetailFileValue = intProzent
+            bgwAktCopyThread.ReportProgress(0)
+            System.Windows.Forms.Application.DoEvents()
+            outFile.Write(chunk, 0, intCnt)
+          Loop
+        Finally
+          outFile.Close()
+          httpRes.GetResponseStream.Close()
+        End Try
 
         ' outFile is closed before its length is read, so all buffered bytes are counted.
         Dim FSize As New System.IO.FileInfo(TmpFilename)
@@ -496,7 +504,13 @@ Module modUpdateServerClientSchreiben
           ' The temporary file is copied into the final file rather than moved. FileMode.Create
           ' truncates an existing file, so the old content is replaced only at this point.
           Dim fIn As Stream = File.Open(TmpFilename, FileMode.Open, FileAccess.Read)
-          Dim fOut As Stream = File.Open(strFilenameNew, FileMode.Create, FileAccess.Write)
+          Dim fOut As Stream = Nothing
+          Try
+            fOut = File.Open(strFilenameNew, FileMode.Create, FileAccess.Write)
+          Catch
+            fIn.Close()
+            Throw
+          End Try
 
           Dim Chunk2(1023) As Byte
           Dim bytesCopied As Int32 = Chunk2.Length
