@@ -134,9 +134,8 @@ Module modAppAbleich
                                     If drClientRow(dcCol.ColumnName) <> drServerRow(dcCol.ColumnName) Then
                                         If dcCol.ColumnName = "ArtikelLink" Or dcCol.ColumnName = "ArtikelDatei" Or dcCol.ColumnName = "ArtikelExt" Then
                                             ' For these three columns, an empty server value over
-                                            ' a non-empty client value is not a change. If another
-                                            ' column triggers the copy, the empty server value is
-                                            ' still copied over the client value.
+                                            ' a non-empty client value is not a change, and the
+                                            ' copy below keeps the client value.
                                             If Not (drServerRow(dcCol.ColumnName) = "" And drClientRow(dcCol.ColumnName) <> "") Then
                                                 blnFieldHasChanged = True
                                             End If
@@ -235,6 +234,10 @@ Module modAppAbleich
                                         End If
                                     End If
                                 End If
+                                ' An empty Link, Datei or Ext value of the server neither replaces the
+                                ' client's value nor marks the document for download.
+                                Dim bolBehalten As Boolean = (dcCol.ColumnName = "ArtikelLink" Or dcCol.ColumnName = "ArtikelDatei" Or dcCol.ColumnName = "ArtikelExt") AndAlso drServerRow(dcCol.ColumnName) = "" AndAlso drClientRow(dcCol.ColumnName) <> ""
+                                If bolBehalten Then blnFieldHasChanged = False
                                 If blnFieldHasChanged = True Then
                                     Select Case dcCol.ColumnName
                                         Case "Erstelldatum"
@@ -254,7 +257,7 @@ Module modAppAbleich
                                     End Select
                                 End If
                                 '20090327
-                                drClientRow(dcCol.ColumnName) = drServerRow(dcCol.ColumnName)
+                                If Not bolBehalten Then drClientRow(dcCol.ColumnName) = drServerRow(dcCol.ColumnName)
                             End If
                         End If
                     Next
