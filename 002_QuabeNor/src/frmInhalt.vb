@@ -963,7 +963,7 @@ Public Class frmInhalt
         ' Enter (code 13) starts the search. Other keys only edit the text, which is limited to 35
         ' characters by MaxLength.
         If Asc(e.KeyChar) = 13 Then
-            If Not (txtSearch.Value = Nothing And IsDBNull(txtSearch.Value)) Then
+            If Not (IsNothing(txtSearch.Value) OrElse IsDBNull(txtSearch.Value)) Then
                 ' Empty text clears the stored term without touching the result page or label.
                 If txtSearch.Text <> "" Then
                     strAktSuchenText = txtSearch.Text
@@ -1032,7 +1032,7 @@ Public Class frmInhalt
 
             Case "SearchSearch"
                 ' Unlike Enter, an empty field here leaves strAktSuchenText unchanged.
-                If Not (txtSearch.Value = Nothing And IsDBNull(txtSearch.Value)) Then
+                If Not (IsNothing(txtSearch.Value) OrElse IsDBNull(txtSearch.Value)) Then
                     If txtSearch.Text <> "" Then
                         strAktSuchenText = txtSearch.Text
                         Call MakeSearch()
