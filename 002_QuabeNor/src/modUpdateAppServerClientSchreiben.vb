@@ -231,11 +231,11 @@ Module modUpdateAppServerClientSchreiben
                                                                      strLokalFreischaltkey)
 
             ' When the service does not mark the file as in order, the function returns at once
-            ' with strMeldung and strIDIndex both empty. The caller therefore sees no message for
-            ' this file.
+            ' with strMeldung set and strIDIndex empty, so the caller does not write the row.
             If aktUpdateWebFileDaten.bolInOrdnung Then
                 subMeldung("Download von " & GetFileSizeKB(aktUpdateWebFileDaten.dblFileSize) & " für die Datei " & aktUpdateWebFileDaten.strName)
             Else
+                aktWriteClient.strMeldung = "Datei nicht in Ordnung"
                 Return aktWriteClient
             End If
 
