@@ -135,6 +135,12 @@ Public Class SuchenTests
         Dim dtTreffer As New DataTable
         modSuchen.DoSearchIndexWithSnippet(dtTreffer, "Spannbeton")
         Assert.Contains("<b>Spannbeton</b>", CStr(dtTreffer.Rows(0)("strSnippet")))
+        ' Über 150 Zeichen geht der Ausschnitt bis zum Ende des Wortes weiter.
+        Assert.EndsWith("festgehalten...", CStr(dtTreffer.Rows(0)("strSnippet")))
+        ' Klammern im Suchtext sind Text, kein Muster.
+        Dim dtKlammer As New DataTable
+        modSuchen.DoSearchIndexWithSnippet(dtKlammer, "Belüftung (Tunnel)")
+        Assert.Equal(1, dtKlammer.Rows(0)("intInhaltAnzahl"))
         Assert.Equal("V1", dtTreffer.Rows(0)("IDArtikel"))
 
         ' Klick auf den Treffer (Verweis "ID=V1" der Ergebnisseite)
@@ -316,7 +322,7 @@ Public Class SuchenTests
         Ausfuehren(strDB, "INSERT INTO staProduktgruppenstruktur (IDProduktgruppenStruktur, IDProduktgruppe, NUMMER, IDArt, Titel, Sortierung, nAnzeigen, nAktiv) VALUES ('S01', 'PG1', '03.01.10', 5, 'Vorbemerkung', 3, 0, 0)")
         Ausfuehren(strDB, "INSERT INTO staProduktgruppenstrukturAusnahmen (IDProduktgruppenStrukturAusnahmen, IDProduktgruppenStruktur, IDProduktgruppe, NUMMER, IDArt, Titel, BeschreibungRTF) VALUES ('AUS1', 'S01', 'PG1', '03.01.10', 5, 'Vorbemerkung', @p1)", "{\rtf1\ansi Hinweise zur Anwendung.\par}")
         Dim arrDokumente(,) As String = {{"V1", "S1", "03.01.11", "Brückenbau", "Allgemeine Grundlagen für Planung und Bau von Brücken im Straßennetz. Die Brücke aus Spannbeton wird jährlich geprüft, die Ergebnisse der Prüfung werden im Prüfbuch des Bauwerks festgehalten und ausgewertet."},
-                                         {"V2", "S2", "03.01.12", "Tunnelbau", "Der Tunnel im Fels braucht eine Belüftung."}}
+                                         {"V2", "S2", "03.01.12", "Tunnelbau", "Der Tunnel im Fels braucht eine Belüftung (Tunnel)."}}
         For intDok As Integer = 0 To 1
             Dim bytDatei() As Byte = DokumentTests.PDFErzeugen({arrDokumente(intDok, 3)}, {arrDokumente(intDok, 3)}, {0})
             File.WriteAllBytes(Path.Combine(strNeu, arrDokumente(intDok, 0) & ".pdf"), bytDatei)
