@@ -70,6 +70,33 @@ Public Class DatenbankTests
     End Sub
 
     <Fact>
+    Public Sub MakeDetailVergleichMitDatei_LeererLinkDesServers_BleibtBeimClient()
+        ' Der Server ändert die Bezeichnung und liefert Link, Datei und Endung leer.
+        Dim dsServer As New DataSet, dsClient As New DataSet
+        For Each ds As DataSet In {dsServer, dsClient}
+            Dim dt As DataTable = ds.Tables.Add("staProduktgruppenArtikelgruppenArtikel")
+            For Each strSpalte As String In {"IDArtikel", "Bezeichnung", "ArtikelLink", "ArtikelDatei", "ArtikelExt", "md5FGD"}
+                dt.Columns.Add(strSpalte, GetType(String))
+            Next
+        Next
+        dsClient.Tables(0).Columns.Add("md5FGDCheck", GetType(String))
+        For Each strSpalte As String In {"upDownload", "upAenderung", "upNeu", "upDelete"}
+            dsClient.Tables(0).Columns.Add(strSpalte, GetType(Boolean))
+        Next
+        dsServer.Tables(0).Rows.Add("A1", "neu", "", "", "", "AB12")
+        dsClient.Tables(0).Rows.Add("A1", "alt", "\A1.pdf", "A1.pdf", "pdf", "AB12", "AB12", False, False, False, False)
+
+        Dim bolAenderungen As Boolean = False
+        SollaVo.MakeDetailVergleichMitDatei(dsServer, dsClient, bolAenderungen, "staProduktgruppenArtikelgruppenArtikel", "IDArtikel", Now, False)
+
+        Dim drClient As DataRow = dsClient.Tables(0).Rows(0)
+        Assert.True(bolAenderungen)
+        Assert.Equal("neu", drClient("Bezeichnung"))
+        Assert.Equal({"\A1.pdf", "A1.pdf", "pdf"}, {drClient("ArtikelLink"), drClient("ArtikelDatei"), drClient("ArtikelExt")})
+        Assert.False(drClient("upDownload"))
+    End Sub
+
+    <Fact>
     Public Sub JetSql_des_Readers_DELETE_Stern_und_Datumsliteral()
         ' Die Tabellen des Readers (RENBEDOR3.fgd), die SQL-Texte wie in modDaten.vb (News) und
         ' modUpdateAppDateiImportSchreiben.vb (Einzelbezugs-Lizenzen leeren).
