@@ -127,6 +127,23 @@ Public Class UpdateTests
     End Sub
 
     <Fact>
+    Public Sub ServerUpdate_ZweiterLauf_FindetKeineUpdates()
+        Dim strOffline As String = LokalerOrdner()
+        Dim strServer As String = CDOrdner()
+        ' Die Lizenz auch beim Server; Ja/Nein-Spalten ohne Wert auf beiden Seiten.
+        Ausfuehren(Path.Combine(strServer, "RENBEDOR.fgd"), "INSERT INTO staLizenzen (IDLizenzen, Lizenznummer, Name, Ort, Lizenzkey, Registrierung, Freischaltung, IDLizenzart, IDINTProduktgruppe) VALUES ('L1', 1, 'Muster', 'Wien', 'KEY', '', '', 1, 1)")
+        ServerPfadeSetzen(strServer, strOffline)
+
+        For Each strErwartet As String In {"Es sind Updates verfügbar", "Es wurden keine Updates gefunden"}
+            Using frm As New frmLokalServerUpdate With {.aktGeaendert = New clsGeaendert("", "", "", "")}
+                frm.Show()
+                frm.butAutomatischeAktivierung.PerformClick()
+                Assert.Contains(strErwartet, frm.txtLog.Text)
+            End Using
+        Next
+    End Sub
+
+    <Fact>
     Public Sub ServerUpdate_FalscherServerOrdner_ZeigtDieMeldungDesCodes()
         Dim strOffline As String = LokalerOrdner()
         ServerPfadeSetzen(Path.Combine(NeuerOrdner(), "fehlt"), strOffline)
