@@ -5,7 +5,7 @@ Imports System.Windows.Forms
 Imports QuabeNor
 
 ''' <summary>
-''' Issue 11: Dokumente lesen. Ein Datenordner mit einer Produktgruppe (RVS), einem Dokument (PDF
+''' Dokumente lesen. Ein Datenordner mit einer Produktgruppe (RVS), einem Dokument (PDF
 ''' mit drei Seiten und Lesezeichen, Seitenindex in FSVIS), einem Wörterbuch (FSVWB) und einer
 ''' Lizenz, deren Schlüssel die Prüfung ablehnt. Die Daten lädt das Programm selbst (MakeStart,
 ''' MakeInhaltsverzeichnis); danach setzen die Tests, was eine bestandene Lizenzprüfung setzt

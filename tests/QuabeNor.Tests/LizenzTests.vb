@@ -3,7 +3,7 @@ Imports System.Windows.Forms
 Imports QuabeNor
 
 ''' <summary>
-''' Issue 9: Lizenzen und Datenpfade (frmDBEingabe und die Dialoge dahinter). Die Formulare laufen
+''' Lizenzen und Datenpfade (frmDBEingabe und die Dialoge dahinter). Die Formulare laufen
 ''' wie beim Benutzer: Felder füllen, Knöpfe drücken; Meldungen (MsgBox) fängt und beantwortet
 ''' clsMeldungen. Die Pfade und Proxy-Daten stehen in Settings.xml im gemeinsamen Ordner
 ''' (CommonApplicationData\QuabeNor); jeder Test sichert die Datei vorher und stellt sie danach

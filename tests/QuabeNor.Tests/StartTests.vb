@@ -2,7 +2,7 @@ Imports System.Windows.Forms
 Imports QuabeNor
 
 ''' <summary>
-''' Issue 8 (Start) und 3 (Datenbanken): der Reader startet auf einem Datenordner, liest alle
+''' Start und Datenbanken: der Reader startet auf einem Datenordner, liest alle
 ''' Tabellen und füllt seine Bäume daraus; beim Schließen speichert er die Fensterlage.
 ''' Settings.xml im gemeinsamen Ordner wird vorher gesichert und danach wiederhergestellt.
 ''' </summary>

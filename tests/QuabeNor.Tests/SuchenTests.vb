@@ -3,12 +3,12 @@ Imports System.Security.Cryptography
 Imports System.Windows.Forms
 
 ''' <summary>
-''' Issue 12: die Suche des Readers an drei Stellen (Schnellsuche im Hauptfenster, Volltextsuche in
+''' Die Suche des Readers an drei Stellen (Schnellsuche im Hauptfenster, Volltextsuche in
 ''' frmInhalt, Suche im geöffneten Dokument) und die Ansichten von frmInhalt. Jeder Test legt einen
 ''' Datenordner mit Indexzeilen an und lädt ihn mit HauptDatenladen wie beim Start. Die
 ''' Lizenzprüfung lehnt ab und sperrt die Schnellsuche; die Tests dahinter setzen, was eine
 ''' bestandene Prüfung setzt (Gueltig, intSYSLizenzart, MakeMenu), und suchen dann wie ein
-''' Benutzer. Das Dokument selbst öffnet frmPDF (eigenes Issue): geprüft wird bis zum Aufruf, der
+''' Benutzer. Das Dokument selbst öffnet frmPDF (in den Dokument-Tests): geprüft wird bis zum Aufruf, der
 ''' das Fenster des Dokuments anlegt.
 ''' </summary>
 Public Class SuchenTests

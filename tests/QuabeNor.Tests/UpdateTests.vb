@@ -6,7 +6,7 @@ Imports System.Windows.Forms
 Imports Mono.Data.Sqlite
 
 ''' <summary>
-''' Issue 13: die Updates des Readers (Datenträger, lokaler Server, Web-Service, Offline-Datei)
+''' Die Updates des Readers (Datenträger, lokaler Server, Web-Service, Offline-Datei)
 ''' und die Startseite. Jeder Test baut seine Datenordner aus den Schemas, ruft den Code des
 ''' Readers so auf, wie das Programm ihn verbindet, und prüft, was im Datenordner landet.
 ''' Lizenzpflichtige Teile: Die Prüfungen lehnen ab (lokal wie beim Ersatz-Server); die Tests
