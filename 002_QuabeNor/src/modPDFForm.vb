@@ -14,7 +14,7 @@ Module modPDFForm
         Dim strFileExtension As String
 
         Dim Datei As String
-        Dim chWiderstand As Form
+        Dim chFenster As Form
 
         ' No new document opens while a print job is running.
         If bolAktDruck Then
@@ -82,15 +82,15 @@ Module modPDFForm
                     ' Windows are matched by name and title, so the title passed in decides what
                     ' counts as a duplicate. Yes leaves the loop and opens another copy. No (the
                     ' default button) activates the existing window and returns.
-                    For Each chWiderstand In Application.OpenForms
-                        If chWiderstand.Name = "frmPDF" Then
-                            If chWiderstand.Text = strPDFTitel Then
+                    For Each chFenster In Application.OpenForms
+                        If chFenster.Name = "frmPDF" Then
+                            If chFenster.Text = strPDFTitel Then
                                 If MessageBox.Show("Das gewünschte Dokument ist bereits geöffnet." & vbNewLine & vbNewLine & "Wollen Sie dieses ein weiteres Mal öffnen?", _
                                                    "Dokument bereits geöffnet", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
-                                    chWiderstand.BringToFront()
+                                    chFenster.BringToFront()
                                     Exit For
                                 Else
-                                    chWiderstand.Select()
+                                    chFenster.Select()
                                     ' The cursor is set to WaitCursor above, so this early return
                                     ' must restore it.
                                     parentForm.Cursor = Cursors.Default
@@ -175,7 +175,7 @@ Module modPDFForm
         Dim strFileExtension As String
 
         Dim Datei As String
-        Dim chWiderstand As Form
+        Dim chFenster As Form
         Dim PubPDFForm As frmPDF
 
         If CountPDFForms(parentForm) > 14 Then
@@ -226,10 +226,10 @@ Module modPDFForm
                     parentForm.Cursor = Cursors.WaitCursor
                     ' Any MDI child with the same title is reused. An empty strSuchen only
                     ' activates that window; otherwise the search runs in it.
-                    For Each chWiderstand In parentForm.MdiChildren
-                        If chWiderstand.Text = strPDFTitel Then
-                            chWiderstand.Select()
-                            PubPDFForm = chWiderstand
+                    For Each chFenster In parentForm.MdiChildren
+                        If chFenster.Text = strPDFTitel Then
+                            chFenster.Select()
+                            PubPDFForm = chFenster
                             parentForm.Cursor = Cursors.Default
                             If Not strSuchen = "" Then
                                 PubPDFForm.strSuchen = strSuchen
