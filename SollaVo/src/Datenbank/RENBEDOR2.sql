@@ -3,7 +3,7 @@
 -- modUpdateAppClientAbgleich, modUpdateServerClientSchreiben, modUpdateAppServerClientSchreiben,
 -- modUpdateWebStart, modUpdateProduktgruppenSchreiben, modUpdateLizenzSchreiben, modDatumDaten,
 -- modDatenCheck). The article indexes are in FSVIG.fgd and FSVIS.fgd
--- (002_QuabeNor/src/Datenbank/FSVIG.sql, FSVIS.sql).
+-- (QuabeNor/src/Datenbank/FSVIG.sql, FSVIS.sql).
 --
 -- A .fgd file is a SQLite file, opened through the OleDb stand-in (stubs/OleDb). Types as the
 -- stand-in reads them: TEXT (IDs, names, memo text) -> String, INTEGER -> Int64, BIT (Yes/No)
