@@ -8,7 +8,7 @@ Imports System.Runtime.InteropServices
 
 Module modWinspool
 
-    ''' <summary>Same fields, types and order as PRINTER_INFO_2 in frmPDF.4.vb / frmPDFWB.5.vb.</summary>
+    ''' <summary>Same fields, types and order as PRINTER_INFO_2 in frmPDF.Zusatzdokumente.vb / frmPDFWB.Begriffe.vb.</summary>
     <StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Auto)>
     Private Structure DRUCKER_INFO_2
         Dim pServerName As String

@@ -1,6 +1,6 @@
 -- RENBEDOR3.fgd: the reader's database (QuabeNor) in its data folder; the empty file is the
 -- resource My.Resources.RENBEDOR3 (Datenbanken.targets). Tables and columns are those the reader's
--- SQL reads and writes (modDaten MakeStart, modDaten.2, modDatenGet, modSoftwareart, the update
+-- SQL reads and writes (modDaten MakeStart, modDatenProduktgruppeLizenz, modDatenGet, modSoftwareart, the update
 -- writers modUpdateServerClientSchreiben, modUpdateAppServerClientSchreiben, modUpdateCDClientSchreiben,
 -- modUpdateLSClientSchreiben, modUpdateAppDateiImportSchreiben, modUpdateClientAbgleich,
 -- modUpdateLSGetClientDaten, and the import target of modDatenImportRENBEDOR01).
