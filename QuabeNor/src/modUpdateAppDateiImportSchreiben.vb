@@ -150,9 +150,6 @@ Module modUpdateAppDateiImportSchreiben
 
                     IO.File.SetAttributes(strFilenameNew, CType(0, IO.FileAttributes))
 
-                    'File löschen
-                    If IO.File.Exists(tmpFilename) Then IO.File.Delete(tmpFilename)
-
                     subMeldung("Datei " & strTitel & " korrekt übertragen")
 
                     ' strIDIndex is filled only on success. Callers pass it to WriteIndex only
