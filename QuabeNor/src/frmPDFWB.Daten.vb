@@ -58,6 +58,8 @@ Partial Public Class frmPDFWB
         End If
 
         pdfPageView_PageNumberChanged(pdfPageView, EventArgs.Empty)
+        ' Der Aufbau ist fertig: Suchfeld und chkTextmarkieren wirken ab jetzt.
+        bolAufbau = False
 
         If strSuchen <> "" And bolWBDBAktiv Then MakeWBSuchen()
     End Sub

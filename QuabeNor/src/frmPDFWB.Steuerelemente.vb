@@ -252,9 +252,8 @@ Partial Public Class frmPDFWB
                 tvVolltext.Nodes.Clear()
             End If
         End If
-        ' bolAufbau stays True after any edit until TreefillSearch resets it. While it is set,
-        ' later edits do not clear the tree again and chkTextmarkieren changes are ignored.
-        bolAufbau = True
+        ' Later edits do not clear the tree again until TreefillSearch resets bolSucheGeaendert.
+        ' bolAufbau is left as it is, so chkTextmarkieren still switches the work mode.
     End Sub
 
 

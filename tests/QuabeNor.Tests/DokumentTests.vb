@@ -415,6 +415,14 @@ Public Class DokumentTests
         Steuerelement(Of Button)(frm, "butBegriffSuchen").PerformClick()
         Assert.Equal("Begriffe: 1", Steuerelement(Of Label)(frm, "lblDatensätze").Text)
 
+        ' "Text markieren" schaltet den Viewer um, auch nach einer Eingabe ins Suchfeld.
+        Dim pdfViewer As O2S.Components.PDFView4NET.PDFPageView = Steuerelement(Of Control)(frm, "pdfPageView")
+        Steuerelement(Of CheckBox)(frm, "chkTextmarkieren").Checked = True
+        Assert.Equal(O2S.Components.PDFView4NET.UserInteractiveWorkMode.TextSelect, pdfViewer.WorkMode)
+        Steuerelement(Of TextBox)(frm, "txtSuchen").Text = "Asphalt"
+        Steuerelement(Of CheckBox)(frm, "chkTextmarkieren").Checked = False
+        Assert.Equal(O2S.Components.PDFView4NET.UserInteractiveWorkMode.None, pdfViewer.WorkMode)
+
         ' Aus dem Reader genommen bietet der Viewer gleich "Fenster in Reader" an.
         Werkzeug(frm, "mnuAnzeigeAusReader").PerformClick()
         Assert.Equal({True, False}, {Werkzeug(frm, "mnuAnzeigeInReader").Available, Werkzeug(frm, "mnuAnzeigeAusReader").Available})
