@@ -640,11 +640,11 @@ Module modDaten
         ' read month first, so the user's regional format must not be used here.
         strFilter = "(Ausgabedatum IS NULL OR (Ausgabedatum <= #" & datStichdatum.ToString("MM/dd/yyyy", New System.Globalization.DateTimeFormatInfo) & "#))"
 
-        ' The withdrawal window ends today, not at datStichdatum. A structure row stays in only if
-        ' it has no Ausserkraftdatum, or that date lies after the previous Stichtag and no later
-        ' than today. A row whose Ausserkraftdatum is still in the future is left out, just like
-        ' one withdrawn long ago.
-        strFilter = strFilter & " AND (Ausserkraftdatum IS NULL OR (Ausserkraftdatum > #" & datStichdatumAlt.ToString("MM/dd/yyyy", New System.Globalization.DateTimeFormatInfo) & "# AND Ausserkraftdatum <= #" & Now.ToString("MM/dd/yyyy", New System.Globalization.DateTimeFormatInfo) & "#))"
+        ' A structure row stays in if it has no Ausserkraftdatum, or that date lies after the
+        ' previous Stichtag, as for the versions below: a row withdrawn since then is still shown,
+        ' and so is one whose Ausserkraftdatum is still in the future. Only a row withdrawn on or
+        ' before the previous Stichtag is left out.
+        strFilter = strFilter & " AND (Ausserkraftdatum IS NULL OR Ausserkraftdatum > #" & datStichdatumAlt.ToString("MM/dd/yyyy", New System.Globalization.DateTimeFormatInfo) & "#)"
 
         arrRows = dtProduktgruppenstruktur.Select(strFilter, "IDProduktgruppe, IDProduktgruppenStrukturParent, Sortierung, NUMMER, Titel")
 

@@ -66,7 +66,8 @@ Public Class StartTests
         Using objMeldungen As New clsMeldungen(DialogResult.No)
             Dim frm As frmHaupt = ReaderStarten()
             ' Nach einem Update löscht und lädt der Reader seine Daten neu (frmHaupt.Menuefunktionen.vb).
-            Ausfuehren(strDB, "INSERT INTO staProduktgruppenstruktur (IDProduktgruppenStruktur, IDProduktgruppe, NUMMER, IDArt, Titel, Sortierung, nAnzeigen, nAktiv) VALUES ('S2', 'PG-RVS', '03.01.12', 4, 'Tunnelbau', 2, 0, 0)")
+            ' Tunnelbau tritt erst in Jahren außer Kraft und gilt noch.
+            Ausfuehren(strDB, "INSERT INTO staProduktgruppenstruktur (IDProduktgruppenStruktur, IDProduktgruppe, NUMMER, IDArt, Titel, Sortierung, nAnzeigen, nAktiv, Ausserkraftdatum) VALUES ('S2', 'PG-RVS', '03.01.12', 4, 'Tunnelbau', 2, 0, 0, '2099-12-31 00:00:00')")
             Ausfuehren(strDB, "INSERT INTO staProduktVersionen (IDProduktVersion, IDProduktgruppenStruktur, Titel, Versionsnummer, Ausgabedatum, DateiLink, DateiDatei, DateiExt, nAktiv) VALUES ('V2', 'S2', 'Tunnelbau', 1, '2024-01-01 00:00:00', '\V2.pdf', 'V2.pdf', 'pdf', 0)")
             frm.Datenloeschen()
             frm.HauptDatenladen(False)
