@@ -54,9 +54,9 @@ Module modUpdateAppServerClientSchreiben
             myConnSeitenIndex = New System.Data.OleDb.OleDbConnection(strConnectionSeitenIndexWrite)
             myConnSeitenIndex.Open()
         Catch ex As Exception
-            myConnData.Dispose()
-            myConnIndex.Dispose()
-            myConnSeitenIndex.Dispose()
+            If myConnData IsNot Nothing Then myConnData.Dispose()
+            If myConnIndex IsNot Nothing Then myConnIndex.Dispose()
+            If myConnSeitenIndex IsNot Nothing Then myConnSeitenIndex.Dispose()
             MsgBox(ex.Message, vbCritical, "RENBEDOR Reader")
             Exit Function
         End Try
@@ -645,9 +645,9 @@ Module modUpdateAppServerClientSchreiben
             Catch ex As Exception
                 strMeldung = ex.Message
             Finally
-                myDataAdapterIndex.Dispose()
-                myCommandIndex.Dispose()
-                myCommandBuilderIndex.Dispose()
+                If myDataAdapterIndex IsNot Nothing Then myDataAdapterIndex.Dispose()
+                If myCommandIndex IsNot Nothing Then myCommandIndex.Dispose()
+                If myCommandBuilderIndex IsNot Nothing Then myCommandBuilderIndex.Dispose()
             End Try
         End If
 

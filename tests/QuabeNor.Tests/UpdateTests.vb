@@ -303,6 +303,32 @@ Public Class UpdateTests
     End Sub
 
     <Fact>
+    Public Sub WebUpdate_EinzelbezugSchreibfehler_WirdGemeldetStattAbzubrechen()
+        Dim strLokal As String = LokalerOrdner()
+        ServerStarten()
+        ' Ohne Index-Tabelle scheitert das Löschen des alten Index von A1: A1 bleibt aus, der Lauf geht weiter.
+        Ausfuehren(Path.Combine(strLokal, "FSVIG.fgd"), "DROP TABLE staArtikelInhalt")
+        Using objFaenger As New Meldungsfaenger, frm As New frmLokalWebUpdate With {.aktGeaendert = New clsGeaendert("", "", "", ""), .bolKeinDatenaufbau = True}
+            frm.Show()
+            Using objService As New RENBEDORService
+                Assert.True(frm.WebdatenEinzelAbgleichenSchreiben(objService, "", "AL1", Now, "Muster", "Wien", "EINZEL-KEY", "", ""))
+                Assert.Contains("Einzelbezug Artikel A1.pdf wurde nicht übernommen", frm.strCopyTxtLogText)
+                Assert.DoesNotContain("Fehler Datenschreiben", frm.strCopyTxtLogText)
+                Assert.Equal(0, Lesen(Path.Combine(strLokal, "RENBEDOR3.fgd"), "SELECT * FROM staAppArtikel").Rows.Count)
+
+                ' Erster Lauf im Programm, und schon die Index-Datenbank geht nicht auf: Meldung, nichts geschrieben.
+                Dim typModul As Type = GetType(frmLokalWebUpdate).Assembly.GetType("QuabeNor.modUpdateAppServerClientSchreiben")
+                For Each strFeld As String In {"myConnIndex", "myConnSeitenIndex"}
+                    typModul.GetField(strFeld, BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, Nothing)
+                Next
+                File.Delete(Path.Combine(strLokal, "FSVIG.fgd"))
+                frm.WebdatenEinzelAbgleichenSchreiben(objService, "", "AL1", Now, "Muster", "Wien", "EINZEL-KEY", "", "")
+                Assert.Single(objFaenger.lstMeldungen)
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub WebUpdate_OhneVerbindung_ZeigtDenFehlerImProtokoll()
         LokalerOrdner()
         ServiceAdresseSetzen("http://127.0.0.1:" & FreierPort() & "/RENBEDORService.asmx")
